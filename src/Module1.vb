@@ -86,6 +86,7 @@ Module Module1
 
 		frmSplash.Show()
 		frmSplash.Refresh()
+		Application.DoEvents()
 		' Keeps the splash on screen for two seconds before the main form is built.
 		Threading.Thread.Sleep(2000)
 

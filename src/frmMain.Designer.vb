@@ -576,7 +576,7 @@ Partial Class frmMain
         '
         'imlToolbarIcons
         '
-        Me.imlToolbarIcons.ImageStream = CType(resources.GetObject("imlToolbarIcons.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlToolbarIcons.Images.AddStrip(CType(resources.GetObject("imlToolbarIcons.Strip"), System.Drawing.Image))
         Me.imlToolbarIcons.TransparentColor = System.Drawing.Color.Silver
         Me.imlToolbarIcons.Images.SetKeyName(0, "New")
         Me.imlToolbarIcons.Images.SetKeyName(1, "Open")
