@@ -159,9 +159,10 @@ Module Module2
         Loop
 
         ' The count byte holds entries times 8, so c is the first catalogue's entry count. The new
-        ' entry goes before the first entry whose start sector is below the new file's.
+        ' entry goes before the first entry whose start sector is below the new file's, or last
+        ' when there is none.
         c = CInt(DiscImg(start_sector + &H100 + 5) / 8)
-        b = 0
+        b = c
         For d = 0 To c - 1
             e = GetDirOffset(drive, d)
             sector = GetSector(e + &H100) & ""
@@ -191,8 +192,9 @@ Module Module2
 
         start_sector = GetStartSectorOfDrive(drive)
         c = CInt(DiscImg(start_sector + &H100 + 5) / 8)
-        ' An index past the first catalogue is rebased into the second catalogue.
-        If (b >= c And c >= 1) Then
+        ' An index past the first catalogue, or past a full one, is rebased into the second
+        ' catalogue.
+        If (b > c Or b = 31) Then
             b -= c
             start_sector += &H200
             If DiscImg(start_sector + &H100 + 5) = &HF8 Then

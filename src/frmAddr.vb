@@ -69,7 +69,6 @@ Friend Class frmAddr
 	Private Sub cmdOK_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdOK.Click
 		a_load = txtLoad.Text
 		a_exec = txtExec.Text
-		a_change = True
 		' Each failed check exits without closing, so the dialog stays open for correction.
 		If Len(a_load) < 1 Or Len(a_load) > 6 Then
 			MessageBox.Show("Load Address Is Wrong Length", "Error", MessageBoxButtons.OK)
@@ -103,10 +102,13 @@ Friend Class frmAddr
 				Exit Sub
 			End If
 		Next t
+		a_change = True
 		Me.Close()
 	End Sub
 	
 	Private Sub Form_Load()
+		' Only OK after its checks marks a change, so closing the window writes nothing.
+		a_change = False
 		txtLoad.Text = a_load
 		txtExec.Text = a_exec
 	End Sub

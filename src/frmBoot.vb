@@ -73,6 +73,8 @@ Friend Class frmBoot
 		If optExec.Checked Then opts = opts Or &H30S
 		' The change goes straight into DiscImg; Cancel closes without touching it.
 		DiscImg(si + 256 + 6) = opts
+		UpdateSequenceNumber(cur_drive)
+		ShowFree(cur_drive)
 		Me.Close()
 	End Sub
 	

@@ -216,6 +216,7 @@ Partial Public Class frmMain
             imgSplitter.SplitterDistance = 358
             sbStatusBar.Items(0).Width = 319
             sbStatusBar.Items(1).Text = ""
+            cur_drive = 0
             GetRootTitles(0)
         End If
     End Sub
@@ -276,9 +277,11 @@ Partial Public Class frmMain
     End Sub
     Private Sub lvwDB0_ItemSelectionChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lvwDB0.ItemSelectionChanged
         cur_drive = 0
+        If e.IsSelected Then mSelectedItem = e.Item
     End Sub
     Private Sub lvwDB1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lvwDB1.ItemSelectionChanged
         cur_drive = 1
+        If e.IsSelected Then mSelectedItem = e.Item
     End Sub
     Private Sub mnuFileViewDis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileViewDis.Click
         If Not mSelectedItem Is Nothing Then
@@ -381,6 +384,7 @@ Partial Public Class frmMain
         Me.Width = 382
         imgSplitter.SplitterDistance = 358
         sbStatusBar.Items(0).Width = 319
+        cur_drive = 0
         GetRootTitles(0)
 
     End Sub
@@ -414,6 +418,7 @@ Partial Public Class frmMain
         Me.Width = 382
         Me.imgSplitter.SplitterDistance = 358 
         sbStatusBar.Items(0).Width = 319
+        cur_drive = 0
         GetRootTitles(0)
 
     End Sub
@@ -440,6 +445,7 @@ Partial Public Class frmMain
         Me.Width = 382
         Me.imgSplitter.SplitterDistance = 358
         sbStatusBar.Items(0).Width = 319
+        cur_drive = 0
         GetRootTitles(0)
 
     End Sub
@@ -473,6 +479,7 @@ Partial Public Class frmMain
         Me.Width = 382
         imgSplitter.SplitterDistance = 358 
 		sbStatusBar.Items(0).Width = 319
+        cur_drive = 0
         GetRootTitles(0)
 
     End Sub
@@ -584,13 +591,9 @@ Partial Public Class frmMain
         t_lvw = CType(sender, System.Windows.Forms.ListView)
         Dim t_li As System.Windows.Forms.ListViewItem = t_lvw.GetItemAt(e.X, e.Y)
 
-        If Not (t_li Is Nothing) Then
-
-                ' Only a click on an item changes mSelectedItem. A click on blank space keeps the
-                ' previous one, which may be a row in the other list.
-                mSelectedItem = t_li
-
-        End If
+        ' A click on blank space leaves no file selected, so no action uses a row of the other
+        ' list.
+        mSelectedItem = t_li
         If (sender Is Me.lvwDB0) Then cur_drive = 0
         If (sender Is Me.lvwDB1) Then cur_drive = 1
 
@@ -618,7 +621,7 @@ Partial Public Class frmMain
             a_load = mSelectedItem.SubItems(2).Text
             a_exec = mSelectedItem.SubItems(3).Text
             ' Modal, so a_load, a_exec and a_change hold frmAddr's results when it returns.
-            frmAddr.DefInstance.ShowDialog()
+            frmAddr.CreateInstance().ShowDialog()
             If a_change = True Then
                 SetFileAddr(mSelectedItem.Text, a_load, a_exec)
                 ' The entry is found again by name because list rows are not in catalogue order.
@@ -636,17 +639,9 @@ Partial Public Class frmMain
         End If
     End Sub
     Public Sub mnuFileRename_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileRename.Click
-        Dim mLV As ListView
-        If cur_drive = 0 Then
-            mLV = lvwDB0
-        Else
-            mLV = lvwDB1
-        End If
         If Not (mSelectedItem Is Nothing) Then
-            If Not (mLV.FocusedItem Is Nothing) Then
-                ' This only starts editing; the rename itself happens in lvwDB_AfterLabelEdit.
-                mLV.FocusedItem.BeginEdit()
-            End If
+            ' This only starts editing; the rename itself happens in lvwDB_AfterLabelEdit.
+            mSelectedItem.BeginEdit()
         End If
     End Sub
     Public Sub mnuFileSelectAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileSelectAll.Click
@@ -1125,10 +1120,12 @@ Partial Public Class frmMain
 
     Private Sub lvwDB0_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwDB0.Enter
         cur_drive = 0
+        mSelectedItem = If(lvwDB0.SelectedItems.Count > 0, lvwDB0.SelectedItems(0), Nothing)
     End Sub
 
     Private Sub lvwDB1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwDB1.Enter
         cur_drive = 1
+        mSelectedItem = If(lvwDB1.SelectedItems.Count > 0, lvwDB1.SelectedItems(0), Nothing)
     End Sub
 
     Private Sub mnuDiscSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDiscSave.Click

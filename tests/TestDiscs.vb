@@ -89,3 +89,30 @@ Public Module TestDiscs
         Return r
     End Function
 End Module
+
+Public Module Dialogs
+    ''' <summary>Acts on the first shown form of type T from a timer that ticks inside the modal loop
+    ''' of ShowDialog or MessageBox, so no test waits on a dialog.</summary>
+    Public Sub WhenOpen(Of T As Form)(act As Action(Of T), Optional typeName As String = Nothing)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms
+                                    If TypeOf f Is T AndAlso f.Visible AndAlso (typeName Is Nothing OrElse f.GetType().Name = typeName) Then
+                                        tm.Stop() : tm.Dispose() : act(DirectCast(f, T)) : Return
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>Closes the next message box and hands back its text.</summary>
+    Public Function NextMessage() As Func(Of String)
+        Dim text As String = Nothing
+        WhenOpen(Of Form)(Sub(f)
+                              text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                              f.Close()
+                          End Sub, "MessageBoxForm")
+        Return Function() text
+    End Function
+
+End Module
