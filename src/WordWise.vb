@@ -1165,7 +1165,8 @@ L38AC:
             If (opt <> 2) Then
                 InputPointer = (InputPointer + 3)
                 CommandType1(func)
-                SkipCommand()
+                ' BP, CP and SP skip themselves and return RegA = 254 with the carry for the caller.
+                If Not (CarryFlag AndAlso RegA = 254) Then SkipCommand()
                 Exit Sub
             End If
         Else

@@ -263,7 +263,7 @@ Friend Class frmMode
                 If dlgCommonDialogSave.FileName = "" Then Exit Sub
                 filename = dlgCommonDialogSave.FileName
 
-                Picture1.Image.Save(filename)
+                Picture1.Image.Save(filename, System.Drawing.Imaging.ImageFormat.Bmp)
 
             End If
 

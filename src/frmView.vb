@@ -430,18 +430,12 @@ Friend Class frmView
                                 pos = pos + 1
                                 Dim t2 As Integer = DiscImg(file_offset + pos)
                                 pos = pos + 1
-                                ' Worked example: b = 68, c = 70, t2 = 64 gives (70 - 64) + 64 +
-                                ' (0 * 256) = 70. Substring(1) drops the sign space from Str.
-                                Dim Txt As Integer = CInt(c - 64)
-                                Select Case b
-                                    Case 68
-                                        Txt = Txt + 64
-                                    Case 116
-                                        Txt = Txt + 128
-                                    Case 100
-                                        Txt = Txt + 192
-                                End Select
-                                Txt = Txt + ((t2 - 64) * 256)
+                                ' b Xor &H54 holds the top two bits of the low byte in bits 4-5
+                                ' and of the high byte in bits 2-3. Worked example: b = 68, c =
+                                ' 70, t2 = 64 gives (70 - 64) + 64 + (0 * 256) = 70. Substring(1)
+                                ' drops the sign space from Str.
+                                Dim Txt As Integer = CInt(c - 64) + (((CInt(b) Xor &H54) * 4) And &HC0)
+                                Txt = Txt + ((t2 - 64) + (((CInt(b) Xor &H54) * 16) And &HC0)) * 256
                                 stex.Append(Str(Txt).Substring(1))
                             End If
                         Else
