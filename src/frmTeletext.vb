@@ -146,7 +146,7 @@ Friend Class frmTeletext
                     If c And 16 Then g.FillRectangle(br(fore), xpos, ypos + 14, CellW \ 2, 6)
                     If c And 64 Then g.FillRectangle(br(fore), xpos + CellW \ 2, ypos + 14, CellW \ 2, 6)
                 ElseIf c <> 32 Then
-                    g.DrawString(TeletextChar(c), fnt, br(fore), New RectangleF(xpos, ypos, CellW, CellH), sf)
+                    g.DrawString(ChrW(c), fnt, br(fore), New RectangleF(xpos, ypos, CellW, CellH), sf)
                 End If
             End If
         Next i
@@ -154,26 +154,4 @@ Friend Class frmTeletext
         g.Dispose()
         Picture1.Image = img
     End Sub
-
-    ''' <summary>
-    ''' The character a MODE 7 screen shows for code c (32 to 127). The teletext set differs from
-    ''' ASCII in a few places.
-    ''' </summary>
-    Private Function TeletextChar(ByVal c As Integer) As String
-        Select Case c
-            Case 35 : Return ChrW(&HA3)    ' pound
-            Case 91 : Return ChrW(&H2190)  ' left arrow
-            Case 92 : Return ChrW(&HBD)    ' one half
-            Case 93 : Return ChrW(&H2192)  ' right arrow
-            Case 94 : Return ChrW(&H2191)  ' up arrow
-            Case 95 : Return "#"
-            Case 96 : Return ChrW(&H2015)  ' long dash
-            Case 123 : Return ChrW(&HBC)   ' one quarter
-            Case 124 : Return ChrW(&H2016) ' double bar
-            Case 125 : Return ChrW(&HBE)   ' three quarters
-            Case 126 : Return ChrW(&HF7)   ' divide
-            Case 127 : Return ChrW(&H25A0) ' block
-            Case Else : Return ChrW(c)
-        End Select
-    End Function
 End Class
