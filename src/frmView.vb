@@ -476,9 +476,9 @@ Friend Class frmView
     End Sub
 
     Public Sub mnuEditNext_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles mnuEditNext.Click
-        If fp <> -1 Then
+        If fp <> -1 And gStr <> "" Then
             ' Moving the caret also changes fp through SelectionChanged, so Find Next searches
-            ' from one past the caret.
+            ' from one past the caret, once a Find has set gStr.
             fp = rtbView.Find(gStr, fp + 1, RichTextBoxFinds.None)
         End If
     End Sub
