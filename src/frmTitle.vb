@@ -66,6 +66,8 @@ Friend Class frmTitle
 		' so it gets a copy rather than the text box.
 		Dim t As String = txtTitle.Text
 		SetTitle(cur_drive, t)
+		' The main window's title then shows the disc as changed.
+		ShowFree(cur_drive)
 		Me.Close()
 	End Sub
 	

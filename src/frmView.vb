@@ -469,6 +469,9 @@ Friend Class frmView
             fp = rtbView.Find(gStr, 0, RichTextBoxFinds.None)
             If fp = -1 Then
                 MessageBox.Show("Text Not Found", Application.ProductName)
+            Else
+                ' Mono's Find returns the match without selecting it, so it is selected here.
+                rtbView.Select(fp, Len(gStr))
             End If
         Else
             fp = -1
@@ -480,6 +483,7 @@ Friend Class frmView
             ' Moving the caret also changes fp through SelectionChanged, so Find Next searches
             ' from one past the caret, once a Find has set gStr.
             fp = rtbView.Find(gStr, fp + 1, RichTextBoxFinds.None)
+            If fp <> -1 Then rtbView.Select(fp, Len(gStr))
         End If
     End Sub
 

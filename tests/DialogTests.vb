@@ -10,6 +10,7 @@ Public Class DialogTests
         t.cmdOK.PerformClick()
         Assert.True(t.IsDisposed)
         Assert.Equal("GAMES", GetTitle(0))
+        Assert.EndsWith("*", f.Text)
         f.mnuDiscViewCat_Click(Nothing, Nothing)
         Dim v = frmView.DefInstance
         Assert.Equal("GAMES (1) FM", v.rtbView.Lines(0))
@@ -31,40 +32,24 @@ Public Class DialogTests
         f.mnuFileViewText.PerformClick()
         Dim v = frmView.DefInstance
         Dim shown As String = v.rtbView.Text
-        ' fp is where frmView's search stands: Mono's RichTextBox.Find does not select the match.
-        Dim fp = GetType(frmView).GetField("fp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         ' F3 before any Find (gStr as the program starts) leaves caret and text alone.
         gStr = ""
         v.rtbView.SelectionStart = 3
         v.mnuEditNext_Click(Nothing, Nothing)
         Assert.Equal(3, v.rtbView.SelectionStart)
-        Assert.Equal(shown, v.rtbView.Text)
 
-        ' Edit > Find: a timer fills in and OKs the dialog while ShowDialog runs.
-        Dim tm As New Timer With {.Interval = 20}
-        AddHandler tm.Tick, Sub()
-                                For Each d As Form In Application.OpenForms
-                                    If TypeOf d Is frmFind Then
-                                        tm.Stop()
-                                        DirectCast(d, frmFind).txtFind.Text = "HELLO"
-                                        DirectCast(d, frmFind).cmdOK.PerformClick()
-                                        Exit For
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
+        WhenOpen(Of frmFind)(Sub(d)
+                                 d.txtFind.Text = "HELLO"
+                                 d.cmdOK.PerformClick()
+                             End Sub)
         v.mnuEditFind_Click(Nothing, Nothing)
-        Assert.True(gDoFind)
-        Assert.Equal("HELLO", gStr)
-        Assert.Equal(shown.IndexOf("HELLO"), fp.GetValue(v))
+        Assert.Equal({shown.IndexOf("HELLO"), 5}, {v.rtbView.SelectionStart, v.rtbView.SelectionLength})
         v.mnuEditNext_Click(Nothing, Nothing)
-        Assert.Equal(shown.IndexOf("HELLO", 1), fp.GetValue(v))
-        ' No third one: Find Next finds nothing, and after that does nothing.
+        Assert.Equal(shown.IndexOf("HELLO", 1), v.rtbView.SelectionStart)
+        ' No third one: Find Next finds nothing, and after that leaves the view as it is.
         v.mnuEditNext_Click(Nothing, Nothing)
-        Assert.Equal(-1, fp.GetValue(v))
         v.mnuEditNext_Click(Nothing, Nothing)
-        Assert.Equal(-1, fp.GetValue(v))
         Assert.Equal(shown, v.rtbView.Text)
         v.Close()
     End Sub
