@@ -69,6 +69,11 @@ Friend Class frmHexFind
 		End If
 	End Sub
 
+	Private Sub frmHexFind_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+		' The editor's Find Next (F3) leaves the focus here, so F3 goes on searching from here too.
+		If e.KeyCode = Keys.F3 Then FindNext()
+	End Sub
+
 	Private Sub cmdFindNext_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdFindNext.Click
 		FindNext()
 	End Sub
