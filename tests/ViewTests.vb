@@ -1,3 +1,5 @@
+Imports System.Drawing
+
 Public Class ViewTests
 
     Private Function View(tag As String, data As Byte(), Optional load As Integer = 0, Optional exec As Integer = 0) As frmView
@@ -51,5 +53,98 @@ Public Class ViewTests
         Assert.Equal("BM", Chr(saved(0)) & Chr(saved(1)))
         frmMode.DefInstance.Close()
     End Sub
+
+    Private Function ViewByMenu(item As ToolStripMenuItem, row As Integer) As frmView
+        fMainForm.lvwDB0.Items(row).Selected = True
+        item.PerformClick()
+        Return frmView.DefInstance
+    End Function
+
+    <Fact>
+    Public Sub ViewAsTextDropsTheTopBitAndLineFeeds()
+        Dim f = Open(MakeSide("TEXT", New DiscFile("$.NOTE", {AscW("O"), AscW("N"), 13, 10, &HC1, AscW("B")})), ".ssd")
+        Dim v = ViewByMenu(f.mnuFileViewText, 0)
+        Try
+            Assert.Equal("View File - $.NOTE", v.Text)
+            Assert.Equal("ON" & vbCrLf & "AB", v.rtbView.Text)
+        Finally
+            v.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ViewAsHexShowsOffsetBytesAndCharactersSixteenToARow()
+        Dim data As New List(Of Byte)(Text("ABCDEFGHIJKLMNOP"))
+        data.AddRange({13, &HC1})
+        Dim f = Open(MakeSide("HEX", New DiscFile("$.DUMP", data.ToArray())), ".ssd")
+        Dim v = ViewByMenu(f.mnuFileViewHex, 0)
+        Try
+            Assert.Equal("000000 : 41 42 43 44 45 46 47 48 49 4A 4B 4C 4D 4E 4F 50  ABCDEFGHIJKLMNOP" & vbCrLf &
+                         "000010 : 0D C1 " & New String(" "c, 42) & " .A" & vbCrLf, v.rtbView.Text)
+        Finally
+            v.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ViewAsDisassemblyListsFromTheLoadAddress()
+        ' LDA #&41 : JSR OSWRCH : BNE back to the start : RTS
+        Dim code As Byte() = {&HA9, &H41, &H20, &HEE, &HFF, &HD0, &HF9, &H60}
+        Dim f = Open(MakeSide("DIS", New DiscFile("$.CODE", code, &HFF1900, &HFF1900),
+                              New DiscFile("$.PROG", {13, 0, 10, 5, &HF1, 13, 255}, &H1900)), ".ssd")
+        Dim v = ViewByMenu(f.mnuFileViewDis, 0)
+        Try
+            Assert.Equal("Disassemble File - $.CODE", v.Text)
+            Dim lines As String() = v.rtbView.Text.Split({vbCrLf}, StringSplitOptions.None)
+            ' address, bytes, instruction, then the bytes as characters with the top bit cleared
+            Assert.Matches("^1900  A9 41       LDA  #&41 +\)A$", lines(0))
+            Assert.Matches("^1902  20 EE FF    JSR  oswrch +  n\.$", lines(1))
+            Assert.Matches("^1905  D0 F9       BNE  &1900 +Py$", lines(2))
+            Assert.Matches("^1907  60          RTS +`$", lines(3))
+            Assert.Equal({"", ""}, {lines(4), lines(5)})    ' RTS is followed by a blank line
+        Finally
+            v.Close()
+        End Try
+        ' a file from 13 to 255 is BASIC and is not disassembled
+        v = ViewByMenu(f.mnuFileViewDis, 1)
+        Dim shown As String = v.rtbView.Text
+        v.Close()
+        Assert.Equal("This appears to be a BASIC program", shown)
+    End Sub
+
+    <Fact>
+    Public Sub ModeViewDrawsTheBytesAsPixels()
+        ' One strip of 640 bytes: eight bytes per character cell, one byte per pixel row.
+        Dim screen(639) As Byte
+        screen(0) = &HA5   ' MODE 1: colours 2, 1, 2, 1
+        screen(1) = &HFF   ' the next row: four of colour 3
+        screen(8) = &HF    ' the next cell: four of colour 1
+        Dim f = Open(MakeSide("MODE", New DiscFile("$.SCREEN", screen, &H3000)), ".ssd")
+        f.lvwDB0.Items(0).Selected = True
+        f.mnuFileViewMode1.PerformClick()
+        Dim m = frmMode.DefInstance
+        Try
+            Assert.Equal("View Mode 1 File - $.SCREEN", m.Text)
+            ' MODE 1 pixels are two screen pixels wide, and each row is two high.
+            Assert.Equal("YRYRRK", Colours(m.Picture1.Image, 1, 1, 3, 0, 5, 1, 7, 1, 9, 0, 17, 0))
+            Assert.Equal("WWK", Colours(m.Picture1.Image, 1, 2, 7, 3, 1, 4))
+            ' The same bytes in MODE 0: a bit a pixel, one screen pixel wide.
+            m.cmdMode0.PerformClick()
+            Assert.Equal("WKWKKW", Colours(m.Picture1.Image, 0, 0, 1, 1, 2, 0, 4, 1, 8, 0, 12, 1))
+        Finally
+            m.Close()
+        End Try
+    End Sub
+
+    ''' <summary>The colours at the (x, y) points as letters: K black, R red, Y yellow, W white.</summary>
+    Private Function Colours(img As Image, ParamArray xy() As Integer) As String
+        Dim s As String = ""
+        For i As Integer = 0 To xy.Length - 1 Step 2
+            Dim argb As Integer = CType(img, Bitmap).GetPixel(xy(i), xy(i + 1)).ToArgb()
+            s &= If(argb = Color.Black.ToArgb(), "K", If(argb = Color.Red.ToArgb(), "R",
+                 If(argb = Color.Yellow.ToArgb(), "Y", If(argb = Color.White.ToArgb(), "W", "?"))))
+        Next
+        Return s
+    End Function
 
 End Class
