@@ -1,15 +1,7 @@
 Public Class RegisterTests
 
-    ' xunit loads a shadow copy of the program, and Mono looks for the Kernel32 stand-in beside
-    ' that copy, so the library is put there too.
-    Private Sub KernelBesideTheProgram()
-        Dim copy As String = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "libKernel32.so")
-        If Not File.Exists(copy) Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "libKernel32.so"), copy)
-    End Sub
-
     <Fact>
     Public Sub RegisterShowsTheMachineCharactersAndRefusesAMadeUpKey()
-        KernelBesideTheProgram()
         Dim f = MainForm()
         f.mnuHelpRegister.PerformClick()
         Dim r = frmRegister.DefInstance
