@@ -90,7 +90,6 @@ Friend Class frmTeletext
 
         ' A MODE 7 screen is 1000 bytes.
         If nobytes > 40 * 25 Then nobytes = 40 * 25
-        If startpos + nobytes > DiscImg.Length Then nobytes = DiscImg.Length - startpos
 
         ' Teletext colours 0 to 7: black, red, green, yellow, blue, magenta, cyan, white.
         For i As Integer = 0 To 7
