@@ -130,6 +130,8 @@ Partial Public Class frmMain
             'NOTE: Do NOT set .Selected until AFTER SubItems have been added
             mItem.Selected = False
         Next t_addr
+        ' Rows were compared while their columns were still missing, so a column sort is redone now.
+        mLV.Sort()
 
 
         'Get Free Space For Title Bar
@@ -1150,11 +1152,11 @@ Partial Public Class frmMain
             Dim sy As String
 
             ' An item without the requested column sorts before the other item.
-            If col > CType(x, ListViewItem).SubItems.Count Then
+            If col >= CType(x, ListViewItem).SubItems.Count Then
                 Compare = -1
                 Exit Function
             End If
-            If col > CType(y, ListViewItem).SubItems.Count Then
+            If col >= CType(y, ListViewItem).SubItems.Count Then
                 Compare = -1
                 Exit Function
             End If

@@ -107,6 +107,29 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub ARebuiltListKeepsTheColumnSortChosen()
+        Dim f = Open(MakeSide("SORT", New DiscFile("$.ALPHA", New Byte(299) {}), New DiscFile("$.BETA", Text("1"), locked:=True),
+                              New DiscFile("$.GAMMA", New Byte(199) {})), ".ssd")
+        Try
+            For Each col As Integer In {1, 4}    ' Att, then Size
+                f.lvwDB0_ColumnClick(f.lvwDB0, New ColumnClickEventArgs(col))
+                SelectOnly(f.lvwDB0, 0)
+                f.mnuFileLock.PerformClick()    ' rebuilds the list
+                Dim cells As New List(Of String)
+                For Each it As ListViewItem In f.lvwDB0.Items : cells.Add(it.SubItems(col).Text) : Next
+                Dim sorted As New List(Of String)(cells)
+                sorted.Sort(AddressOf String.Compare)
+                If f.lvwDB0.Tag = SortOrder.Descending Then sorted.Reverse()
+                Assert.Equal(3, cells.Count)
+                Assert.Equal(sorted, cells)
+            Next
+            Assert.Equal({"$.ALPHA", "$.GAMMA", "$.BETA"}, Names(f))    ' Size, descending
+        Finally
+            f.lvwDB0.ListViewItemSorter = Nothing : f.lvwDB0.Sorting = SortOrder.None    ' the next rebuild sorts by name again
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeleteRefusesALockedFileUnlessDeleteLockedIsOn()
         Dim f = Open(MakeSide("DEL", New DiscFile("$.LOCKED", Text("L"), locked:=True), New DiscFile("$.OPEN", Text("O"))), ".ssd")
         Dim setting As Boolean = f.mnuOptionsDelete.Checked
