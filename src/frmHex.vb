@@ -84,6 +84,7 @@ Friend Class frmHex
                     If i Mod 1024 = 0 Then System.Windows.Forms.Application.DoEvents()
                 Next i
                 a_change = True
+                gDirty = True
             End If
         End If
     End Sub

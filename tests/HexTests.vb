@@ -48,6 +48,8 @@ Public Class HexTests
         Assert.Equal("Hex Edit - $.CODE*", edited)
         Assert.Equal("Hex Edit - $.CODE", saved)
         Assert.Equal(CByte(&HAA), DiscImg(2 * 256 + 1))
+        Assert.True(gDirty)
+        Assert.EndsWith("*", f.Text)
     End Sub
 
     <Fact>
