@@ -65,7 +65,12 @@ Module Module2
             mode = " "
             If Dir(FileN & ".INF", vbNormal) <> "" Then
                 FileOpen(1, FileN & ".INF", OpenMode.Input)
-                temp = LineInput(1)
+                ' Only the first line is read, and channel 1 is closed even when there is none.
+                Try
+                    temp = LineInput(1)
+                Finally
+                    FileClose(1)
+                End Try
                 ' Fixed columns with 6-digit addresses: load at column 11, exec at 18, length at
                 ' 25 and mode at 32.
                 If Len(temp) >= 30 AndAlso (temp.Substring(1, 1) = "." And
@@ -76,7 +81,7 @@ Module Module2
                     a_load = temp.Substring(11, 6)
                     a_exec = temp.Substring(18, 6)
                     x = temp.Substring(25, Math.Min(6, temp.Length - 25))
-                    mode = temp.Substring(32, Math.Min(1, temp.Length - 32))
+                    mode = Mid(temp, 33, 1)
 
                     If CInt("&h" & x) <> seec Then
                     End If
@@ -125,7 +130,6 @@ Module Module2
                         If b > 0 Then mode = temp.Substring(b - 1, Math.Min(1, temp.Length - (b - 1)))
                     End If
                 End If
-                FileClose(1)
             Else
                 fileName = Dir(FileN, vbNormal).Trim.Substring(0, Math.Min(9, Dir(FileN, vbNormal).Trim.Length))
                 dpos = DOS_TO_DFS(fileName)
@@ -183,10 +187,11 @@ Module Module2
                     Exit For
                 End If
             Next
-            ' When the first catalogue is full at 31 entries and no later entry matches, the file
-            ' goes at the start of the second catalogue.
-            If (b = 0 And c = 31) Then
-                b = 31
+            ' When the first catalogue is full at 31 entries, the file goes into the second: before
+            ' the entry the loop above stopped at, or last when it ran through (d is then
+            ' last_entry + 1).
+            If c = 31 Then
+                b = c + d
             End If
         End If
 
@@ -734,6 +739,7 @@ Module Module2
             If (GetAttr(files(d)) And vbDirectory) = vbDirectory Then
                 DelTree(files(d))
             Else
+                File.SetAttributes(files(d), FileAttributes.Normal)
                 File.Delete(files(d))
             End If
         Next

@@ -54,6 +54,22 @@ Public Class CatalogueRuleTests
     End Sub
 
     <Fact>
+    Public Sub AWatfordImportGoesToTheSecondCatalogueWhenTheFirstIsFull()
+        ' 31 one-byte files from sector 4 up, with sector 20 left free
+        Dim pairs As New List(Of Integer)
+        For n As Integer = 0 To 30 : pairs.AddRange({If(n < 15, 35 - n, 34 - n), 1}) : Next
+        Open(Side(True, pairs.ToArray()), ".ssd")
+        Dim host As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"), "NEW")
+        Directory.CreateDirectory(Path.GetDirectoryName(host))
+        File.WriteAllBytes(host, Text("N"))
+
+        Assert.False(ImportFile(0, host))
+        Assert.Equal({&HF8, 8}, {CInt(DiscImg(256 + 5)), CInt(DiscImg(768 + 5))})
+        Assert.Equal({"$.F30", "$.NEW"}, {GetName(0, 30), GetName(0, 31)})
+        Assert.Equal("014", GetSector(GetDirOffset(0, 31) + 256))
+    End Sub
+
+    <Fact>
     Public Sub FreeSpaceRunsCountAZeroLengthFileAsOneSector()
         ' 256 bytes at 2, nothing at 5, 257 bytes at 7-8, 512 bytes at the last two sectors
         Open(Side(False, 798, 512, 7, 257, 5, 0, 2, 256), ".ssd")

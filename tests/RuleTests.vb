@@ -8,7 +8,7 @@ Public Class RuleTests
         Directory.CreateDirectory(folder)
         Dim host As String = Path.Combine(folder, hostName)
         File.WriteAllBytes(host, Text("DATA"))
-        If infLine IsNot Nothing Then File.WriteAllText(host & ".INF", infLine & vbCrLf)
+        If infLine IsNot Nothing Then File.WriteAllText(host & ".INF", If(infLine = "", "", infLine & vbCrLf))
         ImportFile(0, host)
         Dim e As Integer = GetDirOffset(0, 0)
         Return String.Join("|", GetName(0, 0), GetFileAttr(e), GetLoad(e + 256), GetExec(e + 256), GetSize(e + 256))
@@ -18,12 +18,21 @@ Public Class RuleTests
     Public Sub InfLinesAreReadInTheirThreeFormats()
         ' fixed columns with six digits: load at 11, exec at 18, length at 25, attribute at 32
         Assert.Equal("A.SIX|L|FF1900|008023|000004", Import("F1", "A.SIX      FF1900 008023 000004 L"))
+        ' the same with no attribute field: the line ends after the length
+        Assert.Equal("A.SHORT| |FF1900|008023|000004", Import("F5", "A.SHORT    FF1900 008023 000004"))
         ' fixed columns with eight digits: the low six of each field
         Assert.Equal("B.EIGHT|L|FF1900|FF8023|000004", Import("F2", "B.EIGHT    FFFF1900 FFFF8023 00000004 L"))
         ' free form: fields split at single spaces and widened to six digits; no attribute field
         ' leaves the file unlocked, and a name without a directory goes in "$"
         Assert.Equal("C.FREE|L|003000|003100|000004", Import("F3", "C.FREE 3000 3100 4 L"))
         Assert.Equal("$.NODIR| |FF3000|000001|000004", Import("F4", "NODIR FFFF3000 1 4"))
+        ' an empty .INF has no line to read, which stops that import but leaves the next one free
+        ' to open its files
+        Try
+            Import("F6", "")
+        Catch ex As EndOfStreamException
+        End Try
+        Assert.Equal("$.F7| |000000|000000|000004", Import("F7"))
     End Sub
 
     <Fact>
