@@ -86,7 +86,8 @@ Module Module3
                 SectorLen = (Size - 1) \ 256 + 1
             End If
 
-            If SectorLen < 0 Or SectorLen > 800 Then
+            ' A file that would end past sector 800 cannot be marked in the flag array either.
+            If SectorLen < 0 Or SectorLen > 800 Or Sector + SectorLen - 1 > 800 Then
                 MessageBox.Show("Invalid Disc Format For Drive " & drive, Application.ProductName)
                 NewDisc(drive, 80, False)
                 Exit Sub

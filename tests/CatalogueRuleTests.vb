@@ -70,6 +70,14 @@ Public Class CatalogueRuleTests
     End Sub
 
     <Fact>
+    Public Sub AFileRunningPastSector800IsAnInvalidDisc()
+        Dim msg = NextMessage()
+        Dim f = Open(Side(False, 799, 768), ".ssd")
+        Assert.Equal("Invalid Disc Format For Drive 0", msg())
+        Assert.Empty(Rows(f.lvwDB0))
+    End Sub
+
+    <Fact>
     Public Sub FreeSpaceRunsCountAZeroLengthFileAsOneSector()
         ' 256 bytes at 2, nothing at 5, 257 bytes at 7-8, 512 bytes at the last two sectors
         Open(Side(False, 798, 512, 7, 257, 5, 0, 2, 256), ".ssd")
