@@ -18,6 +18,9 @@ Module Module6
 		' Byte 5 of the second catalogue sector holds the entry count times eight, so 0x18 means 3
 		' files.
 		numEntries = DiscImg(startsec + 256 + 5) / 8
+		' File data is read from the image as it was, so a file moved down over another file that
+		' has yet to move, in either catalogue, does not destroy it.
+		Dim Src() As Byte = DiscImg.Clone()
 		
 		' Entries are walked from the last index to the first, so the last entry is placed lowest
 		' and entry 0 highest.
@@ -37,13 +40,11 @@ Module Module6
 			' A file already at the target sector is left where it is, but the target still
 			' advances past it.
 			If EndFile <> EndSector Then
-				Offset2 = EndSector * 256 + (cur_drive * 256 * 10 * 80)
-				r = EndFile * 256 + (cur_drive * 256 * 10 * 80)
-				' Copies forward one byte at a time, which relies on the target being below the
-				' source when regions overlap. Only the file's length is copied, not whole
-				' sectors.
+				Offset2 = EndSector * 256 + startsec
+				r = EndFile * 256 + startsec
+				' Only the file's length is copied, not whole sectors.
 				For i = 0 To size - 1
-					DiscImg(Offset2 + i) = DiscImg(r + i)
+					DiscImg(Offset2 + i) = Src(r + i)
 				Next i
 				
 				' The start sector is 10 bits: bits 0-1 of byte 6 take the high part, and the
@@ -70,10 +71,10 @@ Module Module6
 					NewSector = ((size - 1) \ 256) + 1
 				End If
 				If EndFile <> EndSector Then
-					Offset2 = EndSector * 256 + (cur_drive * 256 * 10 * 80)
-					r = EndFile * 256 + (cur_drive * 256 * 10 * 80)
+					Offset2 = EndSector * 256 + startsec
+					r = EndFile * 256 + startsec
 					For i = 0 To size - 1
-						DiscImg(Offset2 + i) = DiscImg(r + i)
+						DiscImg(Offset2 + i) = Src(r + i)
 					Next i
 					
 					DiscImg(Offset + 256 + 6) = (DiscImg(Offset + 256 + 6) And &HFC) Or (EndSector \ 256)

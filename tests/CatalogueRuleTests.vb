@@ -70,6 +70,24 @@ Public Class CatalogueRuleTests
     End Sub
 
     <Fact>
+    Public Sub CompactKeepsASecondCatalogueFileThatLiesBelowTheFirstCataloguesFiles()
+        ' the first catalogue's 31 files at sectors 40 down to 10, the second's one file at 5
+        Dim pairs As New List(Of Integer)
+        For n As Integer = 0 To 30 : pairs.AddRange({40 - n, 1}) : Next
+        pairs.AddRange({5, 1})
+        Dim s = Side(True, pairs.ToArray())
+        For n As Integer = 0 To 31 : s(pairs(2 * n) * 256) = CByte(n + 1) : Next
+        Open(s, ".ssd")
+        Compact(0)
+
+        For n As Integer = 0 To 31
+            Dim e As Integer = GetDirOffset(0, GetPos(0, "$.F" & n.ToString("00"))) + 256
+            Assert.Equal(n + 1, CInt(DiscImg(CInt("&H" & GetSector(e)) * 256)))
+        Next
+        Assert.Equal("36+764", Runs(0))
+    End Sub
+
+    <Fact>
     Public Sub AFileRunningPastSector800IsAnInvalidDisc()
         Dim msg = NextMessage()
         Dim f = Open(Side(False, 799, 768), ".ssd")

@@ -165,6 +165,21 @@ Public Class DiscTests
         Assert.True(gDirty)
     End Sub
 
+    <Fact>
+    Public Sub CompactWorksOnTheDriveItIsGivenWhateverDriveIsCurrent()
+        Dim side0 = MakeSide("SIDE0", New DiscFile("$.A", Text("A0")), New DiscFile("$.B", Text("B0")))
+        Dim side1 = MakeSide("SIDE1", New DiscFile("$.GAP", Text("G")), New DiscFile("$.KEEP", Text("KEEP")))
+        Open(MakeDsd(side0, side1, True), ".dsd")
+        cur_drive = 1
+        DeleteFile("$.GAP", True)
+        cur_drive = 0
+        Compact(1)
+
+        Assert.Equal("002", GetSector(GetDirOffset(1, GetPos(1, "$.KEEP")) + 256))
+        Assert.Equal(Text("KEEP"), FileBytes(1, "$.KEEP"))
+        Assert.Equal({Text("A0"), Text("B0")}, {FileBytes(0, "$.A"), FileBytes(0, "$.B")})
+    End Sub
+
     ''' <summary>Opens a Disc menu view and hands back its lines, trailing spaces cut, joined by "|".</summary>
     Private Function ViewText(item As ToolStripMenuItem) As String
         item.PerformClick()
