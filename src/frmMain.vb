@@ -223,16 +223,17 @@ Partial Public Class frmMain
         End If
     End Sub
     Public Sub QuerySaveChanges()
-        ' The flag is cleared before asking, so answering No drops the changes and no later check
-        ' asks again.
-        gDirty = False
+        ' Answering No clears the flag, so the changes are dropped and no later check asks again.
+        ' A save that is cancelled, refused or fails leaves the flag set.
         If MessageBox.Show("Save your changes now ?", "Changes will be lost", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
             Disc_Save(False)
+        Else
+            gDirty = False
         End If
     End Sub
     Private Sub Disc_Save(ByVal ask As Boolean)
-        ' Any exception inside this block is caught and not reported, and the title is then left
-        ' as it was.
+        ' Any exception inside this block is caught and its message shown, and the title is then
+        ' left as it was.
         Try
             ' When CheckReg returns False nothing is written.
             If CheckReg(True) = False Then
@@ -244,7 +245,7 @@ Partial Public Class frmMain
                 dlgCommonDialogSave.FileName = gsRoot
                 dlgCommonDialogSave.Title = "Save DFS Disc Image As"
                 dlgCommonDialogSave.Filter = "DFS Disc (*.img;*.ssd;*.dsd)|*.img;*.ssd;*.dsd"
-                dlgCommonDialogSave.ShowDialog()
+                If dlgCommonDialogSave.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
                 dlgCommonDialogOpen.FileName = dlgCommonDialogSave.FileName
                 If Err.Number = VB.Constants.vbCancel Then
                     Exit Sub
@@ -265,6 +266,7 @@ Partial Public Class frmMain
             Me.Text = "DFS.NET Explorer - " & gsRoot
             If gDirty Then Me.Text = Me.Text & "*"
         Catch excep As Exception
+            MessageBox.Show(excep.Message, Application.ProductName)
         End Try
     End Sub
     Private Sub mnuFileViewHex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileViewHex.Click
@@ -833,10 +835,11 @@ Partial Public Class frmMain
             Exit Sub
         End If
         If Not (mSelectedItem Is Nothing) Then
-            ' A False result from RenameFile keeps the typed label and reloads the list. True
+            ' A False result from RenameFile reloads the list, which shows the new name, so the
+            ' edit is cancelled: its label would land on the row now at the old index. True
             ' restores the old label.
             If RenameFile(NewLabel, mSelectedItem.Text, mnuOptionsDelete.Checked) = False Then
-                eventArgs.CancelEdit = False
+                eventArgs.CancelEdit = True
                 GetRootTitles(cur_drive)
             Else
                 eventArgs.CancelEdit = True

@@ -126,6 +126,19 @@ Public Class DiscTests
         Assert.Equal("Feature not available in demo mode", msg())
         Assert.Equal(img, File.ReadAllBytes(gsRoot))
         Assert.True(gDirty)
+
+        ' Yes to "Save your changes now ?" (as Exit, Open and New ask) with the save refused: the
+        ' changes stay marked, so the next of those asks again
+        Dim refused As Func(Of String) = Nothing
+        WhenOpen(Of Form)(Sub(m)
+                              refused = NextMessage()
+                              For Each c As Control In m.Controls
+                                  If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then CType(c, Button).PerformClick()
+                              Next
+                          End Sub, "MessageBoxForm")
+        f.QuerySaveChanges()
+        Assert.Equal("Feature not available in demo mode", refused())
+        Assert.True(gDirty)
     End Sub
 
     <Fact>
