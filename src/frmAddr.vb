@@ -7,6 +7,8 @@ Friend Class frmAddr
 	Private Shared m_vb6FormDefInstance As frmAddr
 	Private Shared m_InitializingDefInstance As Boolean
 	Private visualControls() As String = New String() {"components", "ToolTipMain", "txtExec", "txtLoad", "cmdCancel", "cmdOK", "lblExec", "lblLoad"}
+	' The addresses the dialog opened with, given back when it closes without a change.
+	Private mLoad, mExec As String
 
 	Public Sub New()
 		MyBase.New()
@@ -61,7 +63,7 @@ Friend Class frmAddr
 	End Sub
 
 	Private Sub cmdCancel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdCancel.Click
-		' Cancel leaves a_load and a_exec as they were and marks no change.
+		' Cancel marks no change, and closing gives a_load and a_exec back as they were.
 		a_change = False
 		Me.Close()
 	End Sub
@@ -109,10 +111,17 @@ Friend Class frmAddr
 	Private Sub Form_Load()
 		' Only OK after its checks marks a change, so closing the window writes nothing.
 		a_change = False
+		mLoad = a_load
+		mExec = a_exec
 		txtLoad.Text = a_load
 		txtExec.Text = a_exec
 	End Sub
 	
 	Private Sub frmAddr_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
+		' OK sets a_load and a_exec before its checks, so a rejected value is undone here.
+		If Not a_change Then
+			a_load = mLoad
+			a_exec = mExec
+		End If
 	End Sub
 End Class

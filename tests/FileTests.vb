@@ -34,6 +34,7 @@ Public Class FileTests
 
         Assert.Equal("Exec Address Contains Illegal Characters", msg())
         Assert.Equal("001101", f.lvwDB0.Items(0).SubItems(3).Text)
+        Assert.Equal({"001100", "001101"}, {a_load, a_exec})    ' the shared addresses as they were
         Assert.False(gDirty)
     End Sub
 
