@@ -166,6 +166,8 @@ Friend Class frmMode
         Dim Index As Integer = Array.IndexOf(cmdPalet, eventSender)
         frmPalette.DefInstance = frmPalette.CreateInstance
         frmPalette.DefInstance.ShowDialog()
+        ' A form shown with ShowDialog is hidden, not disposed, when it closes.
+        frmPalette.DefInstance.Dispose()
         If gColPick <> -1 Then
             ' The colpal row is the mode number held in Tag, and the column is the button index.
             ' Index relies on cmdPalet(i) being _cmdPalet_i. When gColPick is -1, nothing changes.
@@ -248,8 +250,7 @@ Friend Class frmMode
     Public Sub mnuFileSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileSave.Click
         Dim filename As String
 
-        ' Any exception from the dialog or the save is caught and ignored, so a failed save shows
-        ' no message.
+        ' Any exception from the dialog or the save is caught and its message shown.
         Try
 
             ' The suggested name comes from the item last drawn by a ShowMode routine.
@@ -268,7 +269,7 @@ Friend Class frmMode
             End If
 
         Catch Exep As Exception
-            ' Error
+            MessageBox.Show(Exep.Message, Application.ProductName)
         End Try
     End Sub
 
@@ -465,6 +466,7 @@ Friend Class frmMode
 
         Next loopi
 
+        g.Dispose()
         Picture1.Image = img
     End Sub
 
@@ -738,7 +740,12 @@ Friend Class frmMode
 
         Next i
 
+        ' The timer redraws every 500 ms, so the drawing surface and the picture replaced are
+        ' released each time.
+        g2.Dispose()
+        Dim oldImage As Image = Picture1.Image
         Picture1.Image = img
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
     End Sub
 

@@ -122,8 +122,9 @@ Friend Class frmView
         Catch
         End Try
 
-        ' Keeps wrapped text 25 pixels inside the visible width.
-        rtbView.RightMargin = rtbView.Width - 25
+        ' Keeps wrapped text 25 pixels inside the visible width, and never below 0, which a
+        ' minimized or very narrow window would give.
+        rtbView.RightMargin = Math.Max(rtbView.Width - 25, 0)
 
     End Sub
 
@@ -173,11 +174,11 @@ Friend Class frmView
 
                 If WordWise.Underline Then
                     If Not rtbView.SelectionFont.Underline Then
-                        newFontStyle = currentFont.Style + FontStyle.Underline
+                        newFontStyle = newFontStyle + FontStyle.Underline
                     End If
                 Else
                     If rtbView.SelectionFont.Underline Then
-                        newFontStyle = currentFont.Style - FontStyle.Underline
+                        newFontStyle = newFontStyle - FontStyle.Underline
                     End If
                 End If
 
@@ -557,7 +558,7 @@ Friend Class frmView
             End If
 
         Catch e As Exception
-
+            MessageBox.Show(e.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub

@@ -55,29 +55,6 @@ Public Class FileTests
     End Sub
     Private Const NonPublic As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
-    ''' <summary>Runs the action, closing any message box it shows, and gives the box's text, or
-    ''' Nothing when none showed.</summary>
-    Private Function MessageFrom(act As Action) As String
-        Dim text As String = Nothing
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                For Each m As Form In Application.OpenForms
-                                    If m.GetType().Name = "MessageBoxForm" Then
-                                        text = CStr(m.GetType().GetField("msgbox_text", NonPublic).GetValue(m))
-                                        m.Close()
-                                        Return
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            act()
-        Finally
-            tm.Dispose()
-        End Try
-        Return text
-    End Function
-
     Private Sub SelectOnly(lv As ListView, row As Integer)
         For Each it As ListViewItem In lv.Items
             If it.Index <> row Then it.Selected = False

@@ -115,4 +115,27 @@ Public Module Dialogs
         Return Function() text
     End Function
 
+    ''' <summary>Runs the action, closing any message box it shows, and gives the box's text, or
+    ''' Nothing when none showed.</summary>
+    Public Function MessageFrom(act As Action) As String
+        Dim text As String = Nothing
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each m As Form In Application.OpenForms
+                                    If m.GetType().Name = "MessageBoxForm" Then
+                                        text = CStr(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m))
+                                        m.Close()
+                                        Return
+                                    End If
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            act()
+        Finally
+            tm.Dispose()
+        End Try
+        Return text
+    End Function
+
 End Module

@@ -32,26 +32,52 @@ Public Class ViewTests
         v.Close()
     End Sub
 
+    ''' <summary>Clicks a Save menu item and answers its save dialog with the path: the file name
+    ''' box holds the suggested name, which is replaced by the full path. Gives the text of the
+    ''' message box that follows, which is closed, or Nothing when none shows.</summary>
+    Private Function SaveAs(menu As ToolStripMenuItem, target As String) As String
+        WhenOpen(Of Form)(Sub(d)
+                              For Each c As Control In d.Controls
+                                  If TypeOf c Is ComboBox AndAlso c.Text.Contains(".") Then c.Text = target
+                              Next
+                              For Each c As Control In d.Controls
+                                  If TypeOf c Is Button AndAlso c.Text = "Save" Then CType(c, Button).PerformClick()
+                              Next
+                          End Sub, "DialogForm")
+        Return MessageFrom(AddressOf menu.PerformClick)
+    End Function
+
     <Fact>
     Public Sub ModeViewSavesABmpFile()
         Dim f = Open(MakeSide("MODE", New DiscFile("$.SCREEN", New Byte(&H4FFF) {}, &H3000, &H3000)), ".ssd")
         f.lvwDB0.Items(0).Selected = True
         f.mnuFileViewMode1.PerformClick()
         Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".bmp")
-        ' the save dialog: the file name box holds the suggested name, which is replaced by a full path
-        WhenOpen(Of Form)(Sub(d)
-                              For Each c As Control In d.Controls
-                                  If TypeOf c Is ComboBox AndAlso c.Text.EndsWith(".bmp") Then c.Text = target
-                              Next
-                              For Each c As Control In d.Controls
-                                  If TypeOf c Is Button AndAlso c.Text = "Save" Then CType(c, Button).PerformClick()
-                              Next
-                          End Sub, "DialogForm")
-        frmMode.DefInstance.mnuFileSave.PerformClick()
+        Assert.Null(SaveAs(frmMode.DefInstance.mnuFileSave, target))
 
         Dim saved As Byte() = File.ReadAllBytes(target)
         Assert.Equal("BM", Chr(saved(0)) & Chr(saved(1)))
+        ' a folder that takes no files: the save says why it failed
+        Assert.NotNull(SaveAs(frmMode.DefInstance.mnuFileSave, "/proc/mode.bmp"))
         frmMode.DefInstance.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ViewSaveWritesTheTextAndSaysWhenItCannot()
+        Dim v = View("0", Text("HELLO" & vbCr & "WORLD" & vbCr))
+        Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        Assert.Null(SaveAs(v.mnuFileSave, target))
+        Assert.StartsWith(v.rtbView.Text, File.ReadAllText(target))
+        Assert.Contains("/proc/view.txt", SaveAs(v.mnuFileSave, "/proc/view.txt"))
+        v.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WordWiseShowsBoldAndUnderlineSwitchedOnTogether()
+        Dim v = View("7", Text(Chr(2) & "DS" & Chr(2) & "US" & Chr(7) & "Both" & vbCr), &HFFFFFF, &HFFFFFF)
+        v.rtbView.Select(v.rtbView.Text.IndexOf("Both"), 1)
+        Assert.Equal(FontStyle.Bold Or FontStyle.Underline, v.rtbView.SelectionFont.Style)
+        v.Close()
     End Sub
 
     Private Function ViewByMenu(item As ToolStripMenuItem, row As Integer) As frmView
