@@ -788,9 +788,9 @@ Module Module5
 
         For i = 0 To AddrModeOpCodeBytes(AddrMode(c)) - 1
             ' Clearing bit 7 shows bytes with the top bit set as their ASCII counterpart, so &HC1
-            ' shows as A. Values 0 to &H1E, and &H7F, show as a full stop.
+            ' shows as A. Control codes 0 to &H1F, and &H7F, show as a full stop.
             n = DiscImg(o + i) And &H7F
-            If n < &H1F Or n = &H7F Then n = &H2E
+            If n < &H20 Or n = &H7F Then n = &H2E
             str = str & Chr(n).ToString
         Next
 

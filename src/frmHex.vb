@@ -79,7 +79,8 @@ Friend Class frmHex
         If mProvider.HasChanges() Then
             ' With ask False, OrElse skips the prompt and the bytes are written straight back.
             If Not ask OrElse MessageBox.Show("Save your changes now ?", "Changes will be lost", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
-                For i As Integer = 0 To mSize - 1
+                ' A byte deleted in the editor leaves the provider shorter than the area shown.
+                For i As Integer = 0 To Math.Min(mSize, mProvider.Length) - 1
                     DiscImg(mOffset + i) = mProvider.ReadByte(i)
                     If i Mod 1024 = 0 Then System.Windows.Forms.Application.DoEvents()
                 Next i

@@ -341,7 +341,7 @@
 		Me.Margin = New System.Windows.Forms.Padding(4, 3, 4, 3)
 		Me.Name = "frmMode"
 		Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
 		Me.Text = "View File"
 		Me.MainMenu1.ResumeLayout(false)
 		Me.MainMenu1.PerformLayout

@@ -84,7 +84,7 @@ Partial Class frmRX
 		Me.MinimizeBox = False
 		Me.Name = "frmRX"
 		Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
 		Me.Text = "Receive Disc Image"
 		Me.ResumeLayout(False)
 

@@ -147,7 +147,7 @@ Partial Class frmView
         Me.Margin = New System.Windows.Forms.Padding(4, 3, 4, 3)
         Me.Name = "frmView"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "View File"
         Me.MainMenu1.ResumeLayout(False)
         Me.MainMenu1.PerformLayout()
