@@ -95,29 +95,27 @@ Module Module5
         Dim OpCodeMnemonics(BAD_) As String
         Dim OpCode(255) As Integer
         Dim AddrMode(255) As Integer
-        ' CLD_ - 1 is 14, giving one slot for each addressing mode from IMP_ (0) to ABB_ (14).
-        ' Adding a mode means raising this bound.
-        Dim AddrModeFmt(CLD_ - 1) As String
-        Dim AddrModeOpCodeBytes(CLD_ - 1) As Integer
+        Dim AddrModeFmt(ABB_) As String
+        Dim AddrModeOpCodeBytes(ABB_) As Integer
         Dim i As Integer
         Dim n As Integer
         Dim c As Integer
         Dim s As String = ""
-        OpCodeMnemonics(0) = "ADC"
-        OpCodeMnemonics(1) = "AND"
-        OpCodeMnemonics(2) = "ASL"
-        OpCodeMnemonics(3) = "BCC"
-        OpCodeMnemonics(4) = "BCS"
-        OpCodeMnemonics(5) = "BEQ"
-        OpCodeMnemonics(6) = "BIT"
-        OpCodeMnemonics(7) = "BMI"
-        OpCodeMnemonics(8) = "BNE"
-        OpCodeMnemonics(9) = "BPL"
-        OpCodeMnemonics(10) = "BRA"
-        OpCodeMnemonics(11) = "BRK"
-        OpCodeMnemonics(12) = "BVC"
-        OpCodeMnemonics(13) = "BVS"
-        OpCodeMnemonics(14) = "CLC"
+        OpCodeMnemonics(ADC_) = "ADC"
+        OpCodeMnemonics(AND_) = "AND"
+        OpCodeMnemonics(ASL_) = "ASL"
+        OpCodeMnemonics(BCC_) = "BCC"
+        OpCodeMnemonics(BCS_) = "BCS"
+        OpCodeMnemonics(BEQ_) = "BEQ"
+        OpCodeMnemonics(BIT_) = "BIT"
+        OpCodeMnemonics(BMI_) = "BMI"
+        OpCodeMnemonics(BNE_) = "BNE"
+        OpCodeMnemonics(BPL_) = "BPL"
+        OpCodeMnemonics(BRA_) = "BRA"
+        OpCodeMnemonics(BRK_) = "BRK"
+        OpCodeMnemonics(BVC_) = "BVC"
+        OpCodeMnemonics(BVS_) = "BVS"
+        OpCodeMnemonics(CLC_) = "CLC"
         OpCodeMnemonics(CLD_) = "CLD"
         OpCodeMnemonics(CLI_) = "CLI"
         OpCodeMnemonics(CLV_) = "CLV"
@@ -189,63 +187,61 @@ Module Module5
         OpCode(12) = TSB_
         OpCode(13) = ORA_
         OpCode(14) = ASL_
-        ' From here to OpCode(BAD_), the named constants are used only for their numeric values as
-        ' opcode bytes. CLD_ is 15, so this entry is opcode &H0F, and OpCode(BAD_) is opcode &H45.
-        OpCode(CLD_) = BAD_
-        OpCode(CLI_) = BPL_
-        OpCode(CLV_) = ORA_
-        OpCode(CMP_) = ORA_
-        OpCode(CPX_) = BAD_
-        OpCode(CPY_) = TRB_
-        OpCode(DEC_) = ORA_
-        OpCode(DEX_) = ASL_
-        OpCode(DEY_) = BAD_
-        OpCode(EOR_) = CLC_
-        OpCode(INC_) = ORA_
-        OpCode(INX_) = INC_
-        OpCode(INY_) = BAD_
-        OpCode(JMP_) = TRB_
-        OpCode(JSR_) = ORA_
-        OpCode(LDA_) = ASL_
-        OpCode(LDX_) = BAD_
-        OpCode(LDY_) = JSR_
-        OpCode(LSR_) = AND_
-        OpCode(NOP_) = BAD_
-        OpCode(ORA_) = BAD_
-        OpCode(PHA_) = BIT_
-        OpCode(PHP_) = AND_
-        OpCode(PHX_) = ROL_
-        OpCode(PHY_) = BAD_
-        OpCode(PLA_) = PLP_
-        OpCode(PLP_) = AND_
-        OpCode(PLX_) = ROL_
-        OpCode(PLY_) = BAD_
-        OpCode(ROL_) = BIT_
-        OpCode(ROR_) = AND_
-        OpCode(RTI_) = ROL_
-        OpCode(RTS_) = BAD_
-        OpCode(SBC_) = BMI_
-        OpCode(SEC_) = AND_
-        OpCode(SED_) = AND_
-        OpCode(SEI_) = BAD_
-        OpCode(STA_) = BIT_
-        OpCode(STX_) = AND_
-        OpCode(STY_) = ROL_
-        OpCode(STZ_) = BAD_
-        OpCode(TAX_) = SEC_
-        OpCode(TAY_) = AND_
-        OpCode(TRB_) = DEC_
-        OpCode(TSB_) = BAD_
-        OpCode(TSX_) = BIT_
-        OpCode(TXA_) = AND_
-        OpCode(TXS_) = ROL_
-        OpCode(TYA_) = BAD_
-        OpCode(CLR_) = RTI_
-        OpCode(DEA_) = EOR_
-        OpCode(INA_) = BAD_
-        OpCode(EQU_) = BAD_
-        OpCode(OPT_) = BAD_
-        OpCode(BAD_) = EOR_
+        OpCode(&HF) = BAD_
+        OpCode(&H10) = BPL_
+        OpCode(&H11) = ORA_
+        OpCode(&H12) = ORA_
+        OpCode(&H13) = BAD_
+        OpCode(&H14) = TRB_
+        OpCode(&H15) = ORA_
+        OpCode(&H16) = ASL_
+        OpCode(&H17) = BAD_
+        OpCode(&H18) = CLC_
+        OpCode(&H19) = ORA_
+        OpCode(&H1A) = INC_
+        OpCode(&H1B) = BAD_
+        OpCode(&H1C) = TRB_
+        OpCode(&H1D) = ORA_
+        OpCode(&H1E) = ASL_
+        OpCode(&H1F) = BAD_
+        OpCode(&H20) = JSR_
+        OpCode(&H21) = AND_
+        OpCode(&H22) = BAD_
+        OpCode(&H23) = BAD_
+        OpCode(&H24) = BIT_
+        OpCode(&H25) = AND_
+        OpCode(&H26) = ROL_
+        OpCode(&H27) = BAD_
+        OpCode(&H28) = PLP_
+        OpCode(&H29) = AND_
+        OpCode(&H2A) = ROL_
+        OpCode(&H2B) = BAD_
+        OpCode(&H2C) = BIT_
+        OpCode(&H2D) = AND_
+        OpCode(&H2E) = ROL_
+        OpCode(&H2F) = BAD_
+        OpCode(&H30) = BMI_
+        OpCode(&H31) = AND_
+        OpCode(&H32) = AND_
+        OpCode(&H33) = BAD_
+        OpCode(&H34) = BIT_
+        OpCode(&H35) = AND_
+        OpCode(&H36) = ROL_
+        OpCode(&H37) = BAD_
+        OpCode(&H38) = SEC_
+        OpCode(&H39) = AND_
+        OpCode(&H3A) = DEC_
+        OpCode(&H3B) = BAD_
+        OpCode(&H3C) = BIT_
+        OpCode(&H3D) = AND_
+        OpCode(&H3E) = ROL_
+        OpCode(&H3F) = BAD_
+        OpCode(&H40) = RTI_
+        OpCode(&H41) = EOR_
+        OpCode(&H42) = BAD_
+        OpCode(&H43) = BAD_
+        OpCode(&H44) = BAD_
+        OpCode(&H45) = EOR_
         OpCode(&H46) = LSR_
         OpCode(&H47) = BAD_
         OpCode(&H48) = PHA_
@@ -794,9 +790,8 @@ Module Module5
             str = str & Chr(n).ToString
         Next
 
-        ' CLR_ is 64, which is opcode &H40, and the OpCode table maps that to RTI. So a carriage
-        ' return follows both RTS (&H60) and RTI.
-        If DiscImg(o) = &H60 Or DiscImg(o) = CLR_ Then
+        ' A carriage return follows both RTS (&H60) and RTI (&H40).
+        If DiscImg(o) = &H60 Or DiscImg(o) = &H40 Then
             str = str & (vbCr).ToString
         End If
 
@@ -808,10 +803,9 @@ Module Module5
     ''' unchanged.
     ''' </summary>
     Function os(ByRef o As Integer, ByRef str As String) As Integer
-        ' CLI_ - 1 is 15, giving slots 0 to 15. These hold fifteen entry points plus the end
-        ' marker at oscode(CLD_), which is index 15.
-        Dim oscode(CLI_ - 1) As Integer
-        Dim osinst(CLI_ - 1) As String
+        ' Slots 0 to 15 hold fifteen entry points plus the end marker at oscode(15).
+        Dim oscode(15) As Integer
+        Dim osinst(15) As String
         Dim i As Integer
         oscode(0) = &HB9
         oscode(1) = &HC2
@@ -828,7 +822,7 @@ Module Module5
         oscode(12) = &HF1
         oscode(13) = &HF4
         oscode(14) = &HF7
-        oscode(CLD_) = &HFF
+        oscode(15) = &HFF
         osinst(0) = "rdrm"
         osinst(1) = "even"
         osinst(2) = "find"
