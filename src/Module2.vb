@@ -9,7 +9,7 @@ Module Module2
     ''' </summary>
     Function ImportFile(ByRef drive As Integer, ByRef FileN As String) As Boolean
         Dim Buffer() As Byte
-        Dim temp, a_exec, a_load, mode, fileName, sector, x As String, a, b, c, d, e, last_entry As Integer, seec As Integer
+        Dim temp, a_exec, a_load, mode, fileName, sector, x As String, a, b, c, d, e, last_entry As Integer, fileLength As Integer
         Dim dpos As String = ""
         Dim start_sector As Integer
         ' Each pass deletes an unlocked file with the same name and goes round again. Free space
@@ -21,13 +21,13 @@ Module Module2
 
             If (GetAttr(FileN) And vbDirectory) = vbDirectory Then Return False
 
-            seec = CInt(New FileInfo(FileN).Length)
+            fileLength = CInt(New FileInfo(FileN).Length)
 
             a = -1
             ' First fit among the free areas: a 700-byte file needs an area of at least 3 sectors
             ' (768 bytes).
             For c = 0 To FreeSpaceNum(drive) - 1                                                        ' Find area to store file in
-                If seec <= (FreeSpaceLen(drive, c) * 256) Then
+                If fileLength <= (FreeSpaceLen(drive, c) * 256) Then
                     a = c
                     Exit For
                 End If
@@ -60,7 +60,7 @@ Module Module2
             a_load = "00000000" & Hex(0)
             a_load = a_load.Substring(a_load.Length - 6)
             ' The length is written as six hex digits, so 700 gives "0002BC".
-            x = "00000000" & Hex(seec)
+            x = "00000000" & Hex(fileLength)
             x = x.Substring(x.Length - 6)
             mode = " "
             If Dir(FileN & ".INF", vbNormal) <> "" Then
@@ -83,7 +83,7 @@ Module Module2
                     x = temp.Substring(25, Math.Min(6, temp.Length - 25))
                     mode = Mid(temp, 33, 1)
 
-                    If CInt("&h" & x) <> seec Then
+                    If CInt("&h" & x) <> fileLength Then
                     End If
                 ElseIf Len(temp) >= 37 AndAlso (temp.Substring(10, 1) = " " And
                         temp.Substring(19, 1) = " " And
@@ -97,7 +97,7 @@ Module Module2
                     x = temp.Substring(31, 6)
                     mode = temp.Substring(38)
 
-                    If CInt("&h" & x) <> seec Then
+                    If CInt("&h" & x) <> fileLength Then
                     End If
                 Else
 
@@ -236,8 +236,8 @@ Module Module2
 
         ' The start sector is written as four hex digits. The low byte goes to byte 7 and bits 8-9
         ' go into byte 6.
-        fileName = "0000" & Hex(FreeSpaceMap(drive, a))
-        fileName = fileName.Substring(fileName.Length - 4)
+        sector = "0000" & Hex(FreeSpaceMap(drive, a))
+        sector = sector.Substring(sector.Length - 4)
 
         ' Byte 6 packs bits 16-17 of four values: start sector in bits 0-1, load address in bits
         ' 2-3, length in bits 4-5 and exec address in bits 6-7. A load of "FF1900" stores &H00,
@@ -253,16 +253,16 @@ Module Module2
         DiscImg(e + &H100 + 5) = CInt("&H" & x.Substring(2, Math.Min(2, x.Length - 2)))
         c = c Or (16 * (CInt("&H" & x.Substring(0, Math.Min(2, x.Length))) And 3))
 
-        DiscImg(e + &H100 + 7) = CInt("&H" & fileName.Substring(2, 2))
-        c = c Or (CInt("&H" & fileName.Substring(0, 2)) And 3)
+        DiscImg(e + &H100 + 7) = CInt("&H" & sector.Substring(2, 2))
+        c = c Or (CInt("&H" & sector.Substring(0, 2)) And 3)
         DiscImg(e + &H100 + 6) = c
 
         ' This is the number of sectors to clear, and it is at least one: 700 bytes gives 3 and
         ' 256 bytes gives 1. a_load is reused here as that count.
-        If seec = 0 Then
+        If fileLength = 0 Then
             a_load = 1
         Else
-            a_load = ((seec - 1) \ 256) + 1
+            a_load = ((fileLength - 1) \ 256) + 1
         End If
 
         ' This is reloaded because start_sector may have been moved to the second catalogue above.
@@ -278,11 +278,11 @@ Module Module2
 
         '-- add the file in
 
-        If seec > 0 Then                                                    ' Only read file if it has length
+        If fileLength > 0 Then                                                    ' Only read file if it has length
             FileOpen(1, FileN, OpenMode.Binary)
-            ReDim Buffer(seec - 1)
+            ReDim Buffer(fileLength - 1)
             FileGet(1, Buffer)
-            For d = 0 To seec - 1
+            For d = 0 To fileLength - 1
                 DiscImg(e + d) = Buffer(d)
             Next d
             FileClose(1)                                                                ' Close the file

@@ -19,7 +19,7 @@ Module Module3
     End Sub
 
     Public Sub NewDisc(ByRef drive As Integer, ByRef tracks As Integer, ByRef Watford As Boolean)
-        Dim Sector As Integer, i As Integer, Tot As Integer, Offset As Integer
+        Dim TrackOffset As Integer, Tot As Integer, Offset As Integer
 
         gDirty = False
         Tot = tracks * 10
@@ -27,9 +27,9 @@ Module Module3
 
         For track = 0 To tracks - 1
             ' Each track is 10 sectors of 256 bytes, 2560 bytes.
-            Sector = track * 256 * 10
+            TrackOffset = track * 256 * 10
             For index = 0 To 2560 - 1
-                DiscImg(Offset + Sector + index) = 0
+                DiscImg(Offset + TrackOffset + index) = 0
             Next
         Next
 

@@ -8,7 +8,7 @@ Module Module6
 	''' from the second catalogue into free slots in the first.
 	''' </summary>
 	Public Sub Compact(ByRef drive As Integer)
-        Dim FileNum, FileNum2, EndFile, EndFile2, NewSector, Offset, Offset2, size As Integer
+        Dim FileNum, EndFile, fileSectors, Offset, Offset2, size As Integer
         Dim startsec, numEntries, numEntries2, i, r As Integer
         Dim EndSector As Double
 		
@@ -33,9 +33,9 @@ Module Module6
 			' A zero-length file still reserves one sector, so the next file cannot take its start
 			' sector.
 			If size = 0 Then
-				NewSector = 1
+				fileSectors = 1
 			Else
-				NewSector = ((size - 1) \ 256) + 1
+				fileSectors = ((size - 1) \ 256) + 1
 			End If
 			' A file already at the target sector is left where it is, but the target still
 			' advances past it.
@@ -54,7 +54,7 @@ Module Module6
 				DiscImg(Offset + 256 + 7) = EndSector And &HFF
 			End If
 			
-			EndSector = EndSector + NewSector
+			EndSector = EndSector + fileSectors
 		Next FileNum
 		
 		' Second-catalogue files continue from where the first catalogue's files ended, so they
@@ -66,9 +66,9 @@ Module Module6
 				EndFile = "&H" & GetSector(Offset + 256)
 				size = "&H" & GetSize(Offset + 256)
 				If size = 0 Then
-					NewSector = 1
+					fileSectors = 1
 				Else
-					NewSector = ((size - 1) \ 256) + 1
+					fileSectors = ((size - 1) \ 256) + 1
 				End If
 				If EndFile <> EndSector Then
 					Offset2 = EndSector * 256 + startsec
@@ -81,7 +81,7 @@ Module Module6
 					DiscImg(Offset + 256 + 7) = EndSector And &HFF
 				End If
 				
-				EndSector = EndSector + NewSector
+				EndSector = EndSector + fileSectors
 			Next FileNum
 			
 			' Now go and shift dirs around
@@ -142,11 +142,11 @@ Module Module6
 		'*                                                 *
 		'***************************************************
 		
-        Dim txDrive As Integer
+        Dim dTrack As Integer
         Dim loopcount As Integer
         Dim Offset As Integer
         Dim sTrack As Integer
-        Dim JunkCount As Integer
+        Dim numSectors As Integer
         Dim tempSector(255) As Byte
         Dim drive As Integer
         Dim newSectors As Integer
@@ -166,26 +166,26 @@ Module Module6
         Dim streamLength As Long = New System.IO.FileInfo(sFolder & "\" & FileName & ".dsd").Length
 
         ' Any trailing part sector is ignored.
-        JunkCount = streamLength \ 256
+        numSectors = streamLength \ 256
         FileOpen(1, sFolder & "\" & FileName & ".dsd", OpenMode.Binary)
 
-        For loopcount = 0 To JunkCount - 1
+        For loopcount = 0 To numSectors - 1
             Offset = loopcount * 256
             ' FileGet positions are 1-based.
             FileGet(1, tempSector, Offset + 1)
             sTrack = loopcount \ 10
-            txDrive = sTrack \ 2 + (sTrack Mod 2) * 80
+            dTrack = sTrack \ 2 + (sTrack Mod 2) * 80
             If fMainForm.mnuOptionsInterleaved.Checked = True Then
                 ' With interleaving, even image tracks go to drive 0 and odd ones to drive 1 from
                 ' track 80. Image track 5 becomes track 82.
-                txDrive = sTrack \ 2 + (sTrack Mod 2) * 80
+                dTrack = sTrack \ 2 + (sTrack Mod 2) * 80
             Else
-                txDrive = sTrack
+                dTrack = sTrack
             End If
 
-            Offset = txDrive * 256 * 10 + CInt(loopcount Mod 10) * 256
-            For JunkCount2 As Integer = 0 To 255
-                DiscImg(Offset + JunkCount2) = tempSector(JunkCount2)
+            Offset = dTrack * 256 * 10 + CInt(loopcount Mod 10) * 256
+            For byteIndex As Integer = 0 To 255
+                DiscImg(Offset + byteIndex) = tempSector(byteIndex)
             Next
         Next
         FileClose(1)
@@ -203,8 +203,8 @@ Module Module6
 
             For loopcount = 0 To newSectors - 1
                 Offset = loopcount * 256
-                For JunkCount2 As Integer = 0 To 255
-                    NewImg(Offset + JunkCount2) = DiscImg(Offset + JunkCount2)
+                For byteIndex As Integer = 0 To 255
+                    NewImg(Offset + byteIndex) = DiscImg(Offset + byteIndex)
                 Next
             Next
             My.Computer.FileSystem.WriteAllBytes(dFolder & "\" & FileName & "_A.ssd", NewImg, False)
@@ -220,10 +220,10 @@ Module Module6
 
             For loopcount = 0 To newSectors - 1
                 Offset = loopcount * 256
-                For JunkCount2 As Integer = 0 To 255
+                For byteIndex As Integer = 0 To 255
                     ' Drive 1 starts at 80 tracks x 10 sectors x 256 bytes, the same offset as
                     ' GetStartSectorOfDrive(1).
-                    NewImg(Offset + JunkCount2) = DiscImg(Offset + JunkCount2 + 80 * 10 * 256)
+                    NewImg(Offset + byteIndex) = DiscImg(Offset + byteIndex + 80 * 10 * 256)
                 Next
             Next
             My.Computer.FileSystem.WriteAllBytes(dFolder & "\" & FileName & "_B.ssd", NewImg, False)
