@@ -68,11 +68,11 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub GetRootTitles(ByRef drive As Integer)
-        Dim t_addr As Integer
+        Dim t_entry As Integer
         Dim fname As String
         Dim nLength As Integer
         Dim mLV As ListView
-        Dim mLen As Integer
+        Dim DirOffset As Integer
         If drive = 0 Then
             mLV = lvwDB0
         Else
@@ -97,16 +97,16 @@ Partial Public Class frmMain
         mLV.Sorting = System.Windows.Forms.SortOrder.Ascending
         'show each file in catalogue
         GetStartSectorOfDrive(drive)
-        For t_addr = 0 To GetNumberOfDirEntries(drive) - 1
+        For t_entry = 0 To GetNumberOfDirEntries(drive) - 1
             ' GetDirOffset gives the byte where this entry's name starts in the first catalogue
             ' sector. The matching load, exec, size and sector fields are read 256 bytes (&H100)
             ' further on, in the second sector.
-            mLen = GetDirOffset(drive, t_addr)
+            DirOffset = GetDirOffset(drive, t_entry)
             fname = ""
             For nLength = 0 To 6
                 ' Only the low seven bits of each name byte are kept, so a set top bit never shows
                 ' up as a character in the name.
-                fname = fname & Chr(DiscImg(mLen + nLength) And &H7FS).ToString
+                fname = fname & Chr(DiscImg(DirOffset + nLength) And &H7FS).ToString
 
             Next nLength
             ' The name ends at the first CR if there is one. Otherwise all seven characters are
@@ -119,17 +119,17 @@ Partial Public Class frmMain
             ' after it is shown.
             If Asc(fname.Chars(0)) = &H0S Then Exit For
             'gets next filename
-            fname = Chr(DiscImg(mLen + 7) And &H7FS).ToString & "." & fname.Trim
+            fname = Chr(DiscImg(DirOffset + 7) And &H7FS).ToString & "." & fname.Trim
             mItem = mLV.Items.Add("F" & fname, fname, "book")
-            mItem.SubItems.Add(GetFileAttr(mLen))
+            mItem.SubItems.Add(GetFileAttr(DirOffset))
 
-            mItem.SubItems.Add(GetLoad(mLen + &H100))
-            mItem.SubItems.Add(GetExec(mLen + &H100))
-            mItem.SubItems.Add(GetSize(mLen + &H100))
-            mItem.SubItems.Add(GetSector(mLen + &H100))
+            mItem.SubItems.Add(GetLoad(DirOffset + &H100))
+            mItem.SubItems.Add(GetExec(DirOffset + &H100))
+            mItem.SubItems.Add(GetSize(DirOffset + &H100))
+            mItem.SubItems.Add(GetSector(DirOffset + &H100))
             'NOTE: Do NOT set .Selected until AFTER SubItems have been added
             mItem.Selected = False
-        Next t_addr
+        Next t_entry
         ' Rows were compared while their columns were still missing, so a column sort is redone now.
         mLV.Sort()
 
@@ -168,7 +168,7 @@ Partial Public Class frmMain
         RV.Sort()
         RV.Items.Clear()
     End Sub
-	Private Sub OpenToolStripMenuItem_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDiscOpen.Click
+	Private Sub mnuDiscOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDiscOpen.Click
         Dim curpath As String
 
         ' Asked before the dialog so the current image can still be saved under its own name.
@@ -522,9 +522,9 @@ Partial Public Class frmMain
             lvwDB0.Tag = System.Windows.Forms.SortOrder.Ascending
         End If
         'Sort Using Custom IComparer
-        Dim dtItemCompare As ListViewItemDateComparer = New ListViewItemDateComparer(ColumnNumber, lvwDB0.Tag)
+        Dim itemCompare As ListViewItemComparer = New ListViewItemComparer(ColumnNumber, lvwDB0.Tag)
         ' Assigning a new sorter re-sorts the list at once.
-        lvwDB0.ListViewItemSorter = dtItemCompare
+        lvwDB0.ListViewItemSorter = itemCompare
     End Sub
     Public Sub lvwDB1_ColumnClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ColumnClickEventArgs) Handles lvwDB1.ColumnClick
 
@@ -537,8 +537,8 @@ Partial Public Class frmMain
             lvwDB1.Tag = System.Windows.Forms.SortOrder.Ascending
         End If
         'Sort Using Custom IComparer
-        Dim dtItemCompare As ListViewItemDateComparer = New ListViewItemDateComparer(ColumnNumber, lvwDB1.Tag)
-        lvwDB1.ListViewItemSorter = dtItemCompare
+        Dim itemCompare As ListViewItemComparer = New ListViewItemComparer(ColumnNumber, lvwDB1.Tag)
+        lvwDB1.ListViewItemSorter = itemCompare
     End Sub
 
     Private Sub Ctx_mnuFile_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Ctx_mnuFile.Opening
@@ -620,7 +620,7 @@ Partial Public Class frmMain
 
     End Sub
     Public Sub mnuFileAddresses_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileAddresses.Click
-        Dim t_addr As Integer
+        Dim t_entry As Integer
         If Not (mSelectedItem Is Nothing) Then
             a_load = mSelectedItem.SubItems(2).Text
             a_exec = mSelectedItem.SubItems(3).Text
@@ -630,13 +630,13 @@ Partial Public Class frmMain
                 SetFileAddr(mSelectedItem.Text, a_load, a_exec)
                 ' The entry is found again by name because list rows are not in catalogue order.
                 ' -1 means no match, and the row is left unchanged.
-                t_addr = GetPos(cur_drive, mSelectedItem.Text)
+                t_entry = GetPos(cur_drive, mSelectedItem.Text)
 
-                If t_addr <> -1 Then
-                    Dim mLen As Integer
-                    mLen = GetDirOffset(cur_drive, t_addr)
-                    mSelectedItem.SubItems(2).Text = GetLoad(mLen + &H100)
-                    mSelectedItem.SubItems(3).Text = GetExec(mLen + &H100)
+                If t_entry <> -1 Then
+                    Dim DirOffset As Integer
+                    DirOffset = GetDirOffset(cur_drive, t_entry)
+                    mSelectedItem.SubItems(2).Text = GetLoad(DirOffset + &H100)
+                    mSelectedItem.SubItems(3).Text = GetExec(DirOffset + &H100)
                     ShowFree(cur_drive)
                 End If
             End If
@@ -850,12 +850,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub lvwDB0_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lvwDB0.DragDrop
-		Dim t_message() As String = e.Data.GetData(DataFormats.FileDrop)
+		Dim t_files() As String = e.Data.GetData(DataFormats.FileDrop)
         Dim i As Integer
         Dim s As String
 
         cur_drive = 0
-        For Each s In t_message
+        For Each s In t_files
             ' i is reset before each call, so every import targets drive 0 whatever the previous
             ' call left in it.
             i = 0
@@ -868,12 +868,12 @@ Partial Public Class frmMain
         GetRootTitles(i)
 	End Sub
     Private Sub lvwDB1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lvwDB1.DragDrop
-		Dim t_message() As String = e.Data.GetData(DataFormats.FileDrop)
+		Dim t_files() As String = e.Data.GetData(DataFormats.FileDrop)
         Dim i As Integer
         Dim s As String
 
         cur_drive = 1
-        For Each s In t_message
+        For Each s In t_files
             i = 1
             If ImportFile(i, s) Then
                 Exit For
@@ -1059,7 +1059,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
-        OpenToolStripMenuItem_Click(mnuDiscOpen, New System.EventArgs())
+        mnuDiscOpen_Click(mnuDiscOpen, New System.EventArgs())
     End Sub
 
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
@@ -1069,7 +1069,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuFileHexEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileHexEdit.Click
-        Dim fptr As Integer
+        Dim fsector As Integer
         Dim fsize As Integer
         Dim nfile As Integer
         Dim hf As frmHex
@@ -1079,8 +1079,8 @@ Partial Public Class frmMain
             hf = New frmHex
             fsize = CInt("&H" & mSelectedItem.SubItems(4).Text) 'File Size
             ' The result is in sectors: sector + drive * 800. Sector 2 on drive 1 gives 802.
-            fptr = (CInt("&H" & mSelectedItem.SubItems(5).Text) * 256 + cur_drive * 256 * 10 * 80) / 256 'File Sector
-            hf.Show_File(fptr, fsize, mSelectedItem.Text)
+            fsector = (CInt("&H" & mSelectedItem.SubItems(5).Text) * 256 + cur_drive * 256 * 10 * 80) / 256 'File Sector
+            hf.Show_File(fsector, fsize, mSelectedItem.Text)
             ' a_change was cleared above, so only a change made through this editor reloads the
             ' lists.
             If a_change Then
@@ -1099,15 +1099,15 @@ Partial Public Class frmMain
     End Sub
 
 	Private Sub mnuDiscHexEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDiscHexEdit.Click
-		Dim fptr As Integer
+		Dim fsector As Integer
 		Dim nfile As Integer
         Dim hf As frmHex
         hf = New frmHex()
 
         a_change = False
         ' Drive 1 starts 800 sectors in. 204800 bytes is 800 sectors of 256, one 80-track side.
-        fptr = cur_drive * 256 * 10 * 80 / 256
-        hf.Show_File(fptr, 204800, "Whole Disc : " & CStr(cur_drive))
+        fsector = cur_drive * 256 * 10 * 80 / 256
+        hf.Show_File(fsector, 204800, "Whole Disc : " & CStr(cur_drive))
         If a_change Then
             'Dir entries changed - refresh detail
             If gsRoot.ToUpper.IndexOf(".DSD") >= 0 Then
@@ -1137,7 +1137,7 @@ Partial Public Class frmMain
         Disc_Save(False)
     End Sub
 
-    Friend Class ListViewItemDateComparer
+    Friend Class ListViewItemComparer
         Implements IComparer
         Private col As Integer
         Private _sort As System.Windows.Forms.SortOrder = SortOrder.Ascending
