@@ -41,11 +41,11 @@ Friend Class frmHex
 		Me.Text = "Hex Edit - " & mfName & "*"
 	End Sub
 	Private Sub Form_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
-        Dim consoleLeft As Integer = 0
-        Dim consoleTop As Integer = MainMenu1.Height
-        Dim consoleWidth As Integer = Me.ClientRectangle.Width - (2 * consoleLeft)
-        Dim consoleHeight As Integer = Me.ClientRectangle.Height - consoleTop - sbStatusBar.Height
-        hexbox.SetBounds(consoleLeft, consoleTop, consoleWidth, consoleHeight)
+        Dim boxLeft As Integer = 0
+        Dim boxTop As Integer = MainMenu1.Height
+        Dim boxWidth As Integer = Me.ClientRectangle.Width - (2 * boxLeft)
+        Dim boxHeight As Integer = Me.ClientRectangle.Height - boxTop - sbStatusBar.Height
+        hexbox.SetBounds(boxLeft, boxTop, boxWidth, boxHeight)
     End Sub
 
     Private Sub frmHex_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -141,12 +141,12 @@ Friend Class frmHex
         End If
     End Sub
     Private Sub FindFile()
-        Dim sector As Integer
-        sector = (hexbox.CurrentLine - 1) * 16 + (hexbox.CurrentPositionInLine - 1) + mOffset
+        Dim offset As Integer
+        offset = (hexbox.CurrentLine - 1) * 16 + (hexbox.CurrentPositionInLine - 1) + mOffset
         If cur_drive = 1 Then
             ' Drive 1 starts 51200*4 = 204800 bytes into the image, so this makes the offset
             ' relative to that drive.
-            sector = sector - 51200 * 4
+            offset = offset - 51200 * 4
         End If
         sbStatusBar.Items(0).Text = "Please wait, seaching ..."
         Dim mLV As System.Windows.Forms.ListView
@@ -156,7 +156,7 @@ Friend Class frmHex
             mLV = fMainForm.lvwDB1
         End If
         Dim fName As String
-        fName = SearchFile(mLV, sector \ 256)
+        fName = SearchFile(mLV, offset \ 256)
         sbStatusBar.Items(0).Text = fName
 
     End Sub
