@@ -1033,7 +1033,6 @@ L3670:
     Public Sub JustifyLine()
 
         Dim cur_count As Integer
-        Dim keep_factor As Integer
         Dim num As Integer
         Dim pos As Integer
         Dim c As Integer
@@ -1053,7 +1052,6 @@ L3670:
 
         Loop
 
-        pos = pos
         If (pos >= LineLength) Then
             Exit Sub
         End If
@@ -1075,9 +1073,8 @@ L38AC:
             c = OutputBuffer(pos)
             If ((c = 32) And (prev_char <> 32)) Then
                 prev_char = c
-                keep_factor = pos
                 cur_count = 1
-                MoveOutputBuffer(keep_factor)
+                MoveOutputBuffer(pos)
                 If (OutputPointer >= LineLength) Then
                     Exit Sub
                 End If
@@ -1108,21 +1105,21 @@ L38AC:
     Public Sub MoveOutputBuffer(ByRef num As Integer)
 
         Dim c As Integer
-        Dim opt As Integer
+        Dim pos As Integer
 
-        opt = OutputPointer
+        pos = OutputPointer
         Do
 
-            If (opt = num) Then
-                opt = ((opt + 1) And 255)
-                OutputBuffer(opt) = CByte(Asc(" "))
+            If (pos = num) Then
+                pos = ((pos + 1) And 255)
+                OutputBuffer(pos) = CByte(Asc(" "))
                 OutputPointer = (OutputPointer + 1)
                 Exit Do
             End If
-            c = OutputBuffer(opt)
-            opt = ((opt + 1) And 255)
-            OutputBuffer(opt) = CByte(c)
-            opt = (opt - 2)
+            c = OutputBuffer(pos)
+            pos = ((pos + 1) And 255)
+            OutputBuffer(pos) = CByte(c)
+            pos = (pos - 2)
 
         Loop
 

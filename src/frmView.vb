@@ -435,9 +435,9 @@ Friend Class frmView
                                 ' and of the high byte in bits 2-3. Worked example: b = 68, c =
                                 ' 70, t2 = 64 gives (70 - 64) + 64 + (0 * 256) = 70. Substring(1)
                                 ' drops the sign space from Str.
-                                Dim Txt As Integer = CInt(c - 64) + (((CInt(b) Xor &H54) * 4) And &HC0)
-                                Txt = Txt + ((t2 - 64) + (((CInt(b) Xor &H54) * 16) And &HC0)) * 256
-                                stex.Append(Str(Txt).Substring(1))
+                                Dim target_line As Integer = CInt(c - 64) + (((CInt(b) Xor &H54) * 4) And &HC0)
+                                target_line = target_line + ((t2 - 64) + (((CInt(b) Xor &H54) * 16) And &HC0)) * 256
+                                stex.Append(Str(target_line).Substring(1))
                             End If
                         Else
                             If a > 127 Then a = 32
@@ -768,7 +768,7 @@ Friend Class frmView
 
     Public Sub ShowHex()
 
-        Dim row As Integer
+        Dim col As Integer
         Dim max_rec As Integer
 
         Dim stex As New System.Text.StringBuilder
@@ -779,47 +779,47 @@ Friend Class frmView
         Dim file_size As Integer = CInt("&H" & mSelectedItem.SubItems(4).Text)
         Dim file_offset As Integer = CInt("&H" & mSelectedItem.SubItems(5).Text) * 256 + cur_drive * 256 * 10 * 80
 
-        Dim max_row As Integer = 16
-        Dim max_col As Integer = file_size
+        Dim row_len As Integer = 16
+        Dim bytes_left As Integer = file_size
         Dim i As Integer = 0
 
         ' max_rec is the number of bytes in the current row: 16, or fewer on the last row. A file
         ' of size 0 prints nothing.
-        If max_row <= max_col Then
-            max_rec = max_row
+        If row_len <= bytes_left Then
+            max_rec = row_len
         Else
-            max_rec = max_col
+            max_rec = bytes_left
         End If
         Do While (max_rec > 0) And Not done
 
             stex = New System.Text.StringBuilder("")
             ' The offset column counts from the start of the file, not the disc image.
             stex.Append(("000000" + i.ToString("X")).Substring(Math.Max(("000000" + i.ToString("X")).Length - 6, 0)) + " : ")
-            For row = 1 To max_rec
-                stex.Append(("00" + DiscImg(file_offset + i + row - 1).ToString("X")).Substring(Math.Max(("00" + DiscImg(file_offset + i + row - 1).ToString("X")).Length - 2, 0)) + " ")
+            For col = 1 To max_rec
+                stex.Append(("00" + DiscImg(file_offset + i + col - 1).ToString("X")).Substring(Math.Max(("00" + DiscImg(file_offset + i + col - 1).ToString("X")).Length - 2, 0)) + " ")
             Next
             ' A short last row is padded with 3 spaces per missing byte, so the character column
             ' lines up.
-            For X As Integer = max_rec + 1 To max_row
+            For X As Integer = max_rec + 1 To row_len
                 stex.Append("   ")
             Next
 
             stex.Append(" ")
-            For row = 1 To max_rec
+            For col = 1 To max_rec
                 ' Bit 7 is masked off. Control codes and 127 are shown as ".".
-                Dim tmp_rec As Byte = CByte(DiscImg(file_offset + i + row - 1) And &H7F)
+                Dim tmp_rec As Byte = CByte(DiscImg(file_offset + i + col - 1) And &H7F)
                 If tmp_rec < 32 Or tmp_rec = 127 Then tmp_rec = Asc(".")
                 stex.Append(Chr(tmp_rec).ToString())
             Next
             ShowData(stex.ToString() + Chr(13).ToString())
             i = i + max_rec
 
-            max_col = max_col - max_rec
+            bytes_left = bytes_left - max_rec
 
-            If max_row <= max_col Then
-                max_rec = max_row
+            If row_len <= bytes_left Then
+                max_rec = row_len
             Else
-                max_rec = max_col
+                max_rec = bytes_left
             End If
         Loop
 
@@ -869,8 +869,8 @@ Friend Class frmView
     End Sub
 
     Public Sub ShowHeader(ByRef o As Integer)
-        Dim Page As Integer
-        Dim Option_Renamed As Integer
+        Dim seq_number As Integer
+        Dim boot_option As Integer
 
         Dim boot_string(4) As String
         boot_string(0) = "Off "
@@ -878,14 +878,14 @@ Friend Class frmView
         boot_string(2) = "Run "
         boot_string(3) = "Exec"
         Dim ds As String = Str(cur_drive).Substring(1)
-        ' The page byte is read as two decimal digits, one per nibble, e.g. &H23 shows as 23.
-        Page = (((DiscImg(o + 256 + 4) \ 16) * 10 + (DiscImg(o + 256 + 4) And &HF)) Mod 100)
+        ' The sequence number is read as two decimal digits, one per nibble, e.g. &H23 shows as 23.
+        seq_number = (((DiscImg(o + 256 + 4) \ 16) * 10 + (DiscImg(o + 256 + 4) And &HF)) Mod 100)
         ' Bits 4 and 5 give a value from 0 to 3, which indexes boot_string.
-        Option_Renamed = DiscImg(o + 256 + 6) \ 16 And 3
+        boot_option = DiscImg(o + 256 + 6) \ 16 And 3
 
 
-        ShowData(GetTitle(cur_drive) + " (" + CStr(Page) + ") FM" + Chr(13).ToString())
-        ShowData("Drive " + ds + "             Option" + Str(Option_Renamed) + " (" + boot_string(Option_Renamed) + ")" + Chr(13).ToString())
+        ShowData(GetTitle(cur_drive) + " (" + CStr(seq_number) + ") FM" + Chr(13).ToString())
+        ShowData("Drive " + ds + "             Option" + Str(boot_option) + " (" + boot_string(boot_option) + ")" + Chr(13).ToString())
 
         Dim tx As String = ("Dir. :" + ds + ".$" + New String(" ", 19)).Substring(0, Math.Min(19, ("Dir. :" + ds + ".$" + New String(" ", 19)).Length)) + " Lib. :" + ds + ".$"
 
