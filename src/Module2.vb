@@ -44,7 +44,7 @@ Module Module2
                 ' A count byte of &HF8 is 31 entries times 8, which is a full catalogue. Watford
                 ' discs have a second catalogue &H200 further on, so they are full only when both
                 ' are full.
-                If CInt(DiscImg(e + &H100 + 5)) = &HF8 Then
+                If DiscImg(e + &H100 + 5) = &HF8 Then
                     MessageBox.Show("Directory Full", Application.ProductName)
                     Return True
                 End If
@@ -155,7 +155,7 @@ Module Module2
             e = GetDirOffset(drive, b)
 
             ' Bit 7 of byte 7 is the lock flag.
-            If (CInt(DiscImg(e + 7)) > 127) AndAlso (Not fMainForm.mnuOptionsOverwrite.Checked) Then
+            If (DiscImg(e + 7) > 127) AndAlso (Not fMainForm.mnuOptionsOverwrite.Checked) Then
                 MessageBox.Show("Cannot Overwrite Locked File : " & dpos, Application.ProductName)
                 Return False
             End If
@@ -169,7 +169,7 @@ Module Module2
         b = c
         For d = 0 To c - 1
             e = GetDirOffset(drive, d)
-            sector = GetSector(e + &H100) & ""
+            sector = GetSector(e + &H100)
             If FreeSpaceMap(drive, a) > CInt("&H" & sector) Then
                 b = d
                 Exit For
@@ -180,7 +180,7 @@ Module Module2
             last_entry = CInt(DiscImg(start_sector + &H300 + 5) / 8) - 1
             For d = 0 To last_entry
                 e = GetDirOffset(drive, d + c)
-                sector = GetSector(e + &H100) & ""
+                sector = GetSector(e + &H100)
 
                 If FreeSpaceMap(drive, a) > CInt("&H" & sector) Then
                     b = d + c
@@ -362,7 +362,7 @@ Module Module2
         Offset = GetDirOffset(cur_drive, a)
 
         ' force skips the lock check; ImportFile passes True when replacing a file.
-        If (Not force) AndAlso (CInt(DiscImg(Offset + 7)) > 127) Then
+        If (Not force) AndAlso (DiscImg(Offset + 7) > 127) Then
             MessageBox.Show("Cannot Delete Locked File : " & FileN, Application.ProductName)
             Return True
         End If
@@ -554,7 +554,7 @@ Module Module2
 
         Offset = GetDirOffset(cur_drive, a)
 
-        If (Not force) AndAlso (CInt(DiscImg(Offset + 7)) > 127) Then
+        If (Not force) AndAlso (DiscImg(Offset + 7) > 127) Then
             MessageBox.Show("Cannot Rename Locked File : " & OldName, Application.ProductName)
             Return True
         End If

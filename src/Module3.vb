@@ -205,13 +205,13 @@ Module Module3
     Public Function GetSector(ByRef o As Integer) As String
         GetSector = ""
         ' Bits 0 and 1 plus byte 7 form a 10-bit start sector, three hex digits, at most &H3FF.
-        GetSector = GetSector & ("0" & (CInt(DiscImg(o + 6)) And 3).ToString("X")).Substring(Math.Max(("0" & (CInt(DiscImg(o + 6)) And 3).ToString("X")).Length - 1, 0)) & ("00" & DiscImg(o + 7).ToString("X")).Substring(Math.Max(("00" & DiscImg(o + 7).ToString("X")).Length - 2, 0))
+        GetSector = GetSector & ("0" & (DiscImg(o + 6) And 3).ToString("X")).Substring(Math.Max(("0" & (DiscImg(o + 6) And 3).ToString("X")).Length - 1, 0)) & ("00" & DiscImg(o + 7).ToString("X")).Substring(Math.Max(("00" & DiscImg(o + 7).ToString("X")).Length - 2, 0))
     End Function
 
     Public Function GetFileAttr(ByRef o As Integer) As String
         GetFileAttr = " "
         ' The top bit of byte 7 marks the file as locked.
-        If CInt(DiscImg(o + 7)) > 127 Then GetFileAttr = "L"
+        If DiscImg(o + 7) > 127 Then GetFileAttr = "L"
     End Function
 
     Public Sub CreateFile(ByRef FileN As String)

@@ -792,7 +792,7 @@ Module Module5
 
         ' A carriage return follows both RTS (&H60) and RTI (&H40).
         If DiscImg(o) = &H60 Or DiscImg(o) = &H40 Then
-            str = str & (vbCr).ToString
+            str = str & vbCr
         End If
 
         Disassemble = AddrModeOpCodeBytes(AddrMode(c))

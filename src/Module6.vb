@@ -183,7 +183,7 @@ Module Module6
                 dTrack = sTrack
             End If
 
-            Offset = dTrack * 256 * 10 + CInt(loopcount Mod 10) * 256
+            Offset = dTrack * 256 * 10 + (loopcount Mod 10) * 256
             For byteIndex As Integer = 0 To 255
                 DiscImg(Offset + byteIndex) = tempSector(byteIndex)
             Next

@@ -64,13 +64,13 @@ Friend Class frmBoot
 		Dim si As Integer = GetStartSectorOfDrive(cur_drive)
 		' The boot option is bits 4-5 of the byte at si + 262; And &HCF clears just those two bits
 		' and keeps the other six.
-		Dim opts As Integer = DiscImg(si + 256 + 6) And &HCFS
+		Dim opts As Integer = DiscImg(si + 256 + 6) And &HCF
 		' Off adds nothing, leaving both bits clear; e.g. &H13 with Run chosen becomes &H03 Or
 		' &H20 = &H23.
-		If optOff.Checked Then opts = opts Or &H0S
-		If optLoad.Checked Then opts = opts Or &H10S
-		If optRun.Checked Then opts = opts Or &H20S
-		If optExec.Checked Then opts = opts Or &H30S
+		If optOff.Checked Then opts = opts Or &H0
+		If optLoad.Checked Then opts = opts Or &H10
+		If optRun.Checked Then opts = opts Or &H20
+		If optExec.Checked Then opts = opts Or &H30
 		' The change goes straight into DiscImg; Cancel closes without touching it.
 		DiscImg(si + 256 + 6) = opts
 		UpdateSequenceNumber(cur_drive)
@@ -81,7 +81,7 @@ Friend Class frmBoot
 	Private Sub Form_Load()
 		Dim si As Integer = GetStartSectorOfDrive(cur_drive)
 		' Shift down four bits and keep two, e.g. &H23 \ &H10 = 2, And 3 = 2, which selects Run.
-		Dim flag As Integer = (DiscImg(si + 256 + 6) \ &H10S) And &H3S
+		Dim flag As Integer = (DiscImg(si + 256 + 6) \ &H10) And &H3
 		If flag = 0 Then optOff.Checked = True
 		If flag = 1 Then optLoad.Checked = True
 		If flag = 2 Then optRun.Checked = True

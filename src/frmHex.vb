@@ -55,8 +55,8 @@ Friend Class frmHex
     Private Sub frmHex_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Positions are stored multiplied by 15, so loading divides by 15. The default 105 gives
         ' 7.
-        Me.Left = GetSetting(My.Application.Info.Title, "Settings", "HexLeft", CStr(105)) / 15
-        Me.Top = GetSetting(My.Application.Info.Title, "Settings", "HexTop", CStr(105)) / 15
+        Me.Left = GetSetting(My.Application.Info.Title, "Settings", "HexLeft", "105") / 15
+        Me.Top = GetSetting(My.Application.Info.Title, "Settings", "HexTop", "105") / 15
         Form_Resize(Me, New System.EventArgs())
     End Sub
     Private Sub frmHex_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed

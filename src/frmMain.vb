@@ -9,8 +9,8 @@ Partial Public Class frmMain
         fMainForm = Me
         ' Positions are stored as pixels times 15, so the defaults 8700 and 3900 give 580 and 260
         ' pixels.
-        Me.Left = CInt(GetSetting(My.Application.Info.Title, "Settings", "MainLeft", CStr(8700)) / 15)
-        Me.Top = CInt(GetSetting(My.Application.Info.Title, "Settings", "MainTop", CStr(3900)) / 15)
+        Me.Left = CInt(GetSetting(My.Application.Info.Title, "Settings", "MainLeft", "8700") / 15)
+        Me.Top = CInt(GetSetting(My.Application.Info.Title, "Settings", "MainTop", "3900") / 15)
         gsRoot = GetSetting(My.Application.Info.Title, "Settings", "Root", "C:\")
         Me.Show()
 
@@ -106,7 +106,7 @@ Partial Public Class frmMain
             For nLength = 0 To 6
                 ' Only the low seven bits of each name byte are kept, so a set top bit never shows
                 ' up as a character in the name.
-                fname = fname & Chr(DiscImg(DirOffset + nLength) And &H7FS).ToString
+                fname = fname & Chr(DiscImg(DirOffset + nLength) And &H7F).ToString
 
             Next nLength
             ' The name ends at the first CR if there is one. Otherwise all seven characters are
@@ -117,9 +117,9 @@ Partial Public Class frmMain
             End If
             ' The first entry whose name starts with a zero byte ends the listing, so no entry
             ' after it is shown.
-            If Asc(fname.Chars(0)) = &H0S Then Exit For
+            If Asc(fname.Chars(0)) = &H0 Then Exit For
             'gets next filename
-            fname = Chr(DiscImg(DirOffset + 7) And &H7FS).ToString & "." & fname.Trim
+            fname = Chr(DiscImg(DirOffset + 7) And &H7F).ToString & "." & fname.Trim
             mItem = mLV.Items.Add("F" & fname, fname, "book")
             mItem.SubItems.Add(GetFileAttr(DirOffset))
 

@@ -132,33 +132,33 @@ Friend Class frmMode
         ' The timer must be off outside mode 2, or its next tick would redraw a mode 2 picture
         ' over this one.
         Timer1.Enabled = False
-        Me.Tag = CStr(0)
+        Me.Tag = "0"
         ShowMode0()
     End Sub
 
     Private Sub cmdMode1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMode1.Click
         Timer1.Enabled = False
-        Me.Tag = CStr(1)
+        Me.Tag = "1"
         ShowMode1()
     End Sub
 
     Private Sub cmdMode2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMode2.Click
         ' Starting with Mode2Flash False makes the first frame show colours 8 to 15 unswapped.
         Mode2Flash = False
-        Me.Tag = CStr(2)
+        Me.Tag = "2"
         Timer1.Enabled = True
         ShowMode2()
     End Sub
 
     Private Sub cmdMode4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMode4.Click
         Timer1.Enabled = False
-        Me.Tag = CStr(4)
+        Me.Tag = "4"
         ShowMode4()
     End Sub
 
     Private Sub cmdMode5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdMode5.Click
         Timer1.Enabled = False
-        Me.Tag = CStr(5)
+        Me.Tag = "5"
         ShowMode5()
     End Sub
 
@@ -564,8 +564,8 @@ Friend Class frmMode
     Private Sub Form_Load()
 
         ' The default 84 gives 84 / 15 = 5.6, which CInt rounds to 6 pixels.
-        Me.Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ModeLeft", CStr(84))) / 15)
-        Me.Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ModeTop", CStr(84))) / 15)
+        Me.Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ModeLeft", "84")) / 15)
+        Me.Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ModeTop", "84")) / 15)
 
         ' Palettes are kept as OLE colour integers and turned back into Color with FromOle. The
         ' row is the mode number, and row 3 is never set.

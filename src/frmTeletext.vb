@@ -47,8 +47,8 @@ Friend Class frmTeletext
 
     Private Sub Form_Load()
         ' Positions are stored as pixels times 15, as frmMode does.
-        Me.Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "TeletextLeft", CStr(84))) / 15)
-        Me.Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "TeletextTop", CStr(84))) / 15)
+        Me.Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "TeletextLeft", "84")) / 15)
+        Me.Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "TeletextTop", "84")) / 15)
     End Sub
 
     Private Sub frmTeletext_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -63,10 +63,10 @@ Friend Class frmView
     Private Sub Form_Load()
         ' Stored position and size values are 15 times the pixel values. The default 10770 gives a
         ' width of 718 pixels, and frmView_Closed multiplies by 15 to match.
-        Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewLeft", CStr(105))) / 15)
-        Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewTop", CStr(105))) / 15)
-        Width = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewWidth", CStr(10770))) / 15)
-        Height = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewHeight", CStr(6750))) / 15)
+        Left = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewLeft", "105")) / 15)
+        Top = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewTop", "105")) / 15)
+        Width = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewWidth", "10770")) / 15)
+        Height = CInt(CDbl(GetSetting(My.Application.Info.Title, "Settings", "ViewHeight", "6750")) / 15)
         frmView_Resize(Me, New System.EventArgs())
         done = False
     End Sub
@@ -199,21 +199,21 @@ Friend Class frmView
 
         ' Tag selects the view from 0 to 7. Any other value shows nothing.
         Select Case Convert.ToString(Tag)
-            Case CStr(0)
+            Case "0"
                 ShowText()
-            Case CStr(1)
+            Case "1"
                 ShowHex()
-            Case CStr(2)
+            Case "2"
                 Show_Basic()
-            Case CStr(3)
+            Case "3"
                 ShowMap()
-            Case CStr(4)
+            Case "4"
                 ShowCat()
-            Case CStr(5)
+            Case "5"
                 ShowEx()
-            Case CStr(6)
+            Case "6"
                 ShowDis()
-            Case CStr(7)
+            Case "7"
                 ShowWordwise()
         End Select
 
@@ -554,7 +554,7 @@ Friend Class frmView
             Else
                 ' PrintLine adds a line break after the text.
                 PrintLine(FileNum, rtbView.Text)
-                FileClose(CInt(FileNum))
+                FileClose(FileNum)
             End If
 
         Catch e As Exception
@@ -918,7 +918,7 @@ Friend Class frmView
         Do While file_offset < (file_sec * 256 + cur_drive * 256 * 10 * 80 + filesize) And Not done
 
             stex = ""
-            num_of_bytes = CInt(Disassemble(file_offset, l_addr, stex))
+            num_of_bytes = Disassemble(file_offset, l_addr, stex)
             ShowData(stex + Chr(13).ToString())
 
             ' Disassemble returns the length of the instruction it decoded. The file offset and
