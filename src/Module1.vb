@@ -46,9 +46,9 @@ Module Module1
 			Cursor.Current = Cursors.Default
 			fMainForm.sbStatusBar.Items(0).Text = MSG5
 		ElseIf rPauseFlag Then
-			fMainForm.sbStatusBar.Items(1 + drive - 1).Text = rsMsg & MSG6
+			fMainForm.sbStatusBar.Items(drive).Text = rsMsg & MSG6
 		Else
-			fMainForm.sbStatusBar.Items(1 + drive - 1).Text = rsMsg
+			fMainForm.sbStatusBar.Items(drive).Text = rsMsg
 		End If
 		fMainForm.sbStatusBar.Refresh()
 		fMainForm.Text = "DFS.NET Explorer - " & gsRoot

@@ -2,7 +2,7 @@ Module Module3
 
     Public Sub ShowFree(ByRef drive As Integer)
 
-        Dim Used As Integer, Free As Integer, Totsize As Integer
+        Dim Free As Integer, Totsize As Integer
 
         Dim i As Integer
         Totsize = GetNumberOfSectors(drive)
@@ -56,8 +56,7 @@ Module Module3
     Public Sub GetFreeSpaceMap(ByRef drive As Integer)
 
         ' Index range 0 to 800 gives 801 flags, so a disc of up to 800 sectors fits.
-        Dim DirOffset As Integer, SectorLen As Integer, Size As Integer, Sector As Integer, FreeStart As Integer, FileStart As Integer, Used(-1 + 800 + 1) As Boolean
-        GetStartSectorOfDrive(drive)
+        Dim DirOffset As Integer, SectorLen As Integer, Size As Integer, Sector As Integer, FreeStart As Integer, FileStart As Integer, Used(800) As Boolean
         FileStart = GetRootSector(drive)
         Dim EndSector As Integer = GetNumberOfSectors(drive)
         ' A sector count outside 0 to 800 would overrun the flag array, so the drive is
@@ -132,9 +131,7 @@ Module Module3
     Public Function GetSectorsUsed(ByRef drive As Integer) As Double
 
         GetSectorsUsed = 0.0
-        Dim EndSector As Integer, DirOffset As Integer, Size As Integer, Sector As Integer, SectorLen As Integer, FreeStart As Integer, FileStart As Integer, Used(-1 + 800 + 1) As Boolean
-        GetStartSectorOfDrive(drive)
-        FileStart = GetRootSector(drive)
+        Dim EndSector As Integer, DirOffset As Integer, Size As Integer, Sector As Integer, SectorLen As Integer, Used(800) As Boolean
         EndSector = GetNumberOfSectors(drive)
         For index = 0 To EndSector - 1
             Used(index) = False

@@ -1,7 +1,7 @@
 Module Module4
 
     Public Function Cat(ByRef drive As Integer) As Boolean
-        Dim offset As Integer, Nofn As Integer, i As Integer, fn As New System.Text.StringBuilder()
+        Dim offset As Integer, Nofn As Integer, fn As New System.Text.StringBuilder()
 
 
         For Entry = 0 To GetNumberOfDirEntries(drive) - 1

@@ -174,7 +174,6 @@ Module Module6
             ' FileGet positions are 1-based.
             FileGet(1, tempSector, Offset + 1)
             sTrack = loopcount \ 10
-            dTrack = sTrack \ 2 + (sTrack Mod 2) * 80
             If fMainForm.mnuOptionsInterleaved.Checked = True Then
                 ' With interleaving, even image tracks go to drive 0 and odd ones to drive 1 from
                 ' track 80. Image track 5 becomes track 82.

@@ -86,7 +86,6 @@ Module Module7
 		' The sequence number is BCD and wraps at 100: &H09 becomes &H10, and &H99 becomes &H00.
 		newval = (((DiscImg(startsec + 256 + 4) \ 16) * 10) + (DiscImg(startsec + 256 + 4) Mod 16) + 1) Mod 100
 		DiscImg(startsec + 256 + 4) = ((newval \ 10) * 16) + (newval Mod 10)
-		DiscImg(startsec + 256 + 4) = ((newval \ 10) * 16) + (newval Mod 10)
 		
 		gDirty = True
 	End Sub

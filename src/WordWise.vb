@@ -167,7 +167,6 @@ Module WordWise
 
         Dim pad As Integer
         Dim idx As Integer
-        Dim num As Integer
 
         OutputPointer = 0
         TempOutputPointer = 0
@@ -502,7 +501,6 @@ L353C:
     Public Sub CommandType1(ByRef func As String)
 
         Dim idx As Integer
-        Dim num As Integer
         Dim val As Integer
         Dim cnt As Integer
         Dim cmd As String
@@ -1033,7 +1031,6 @@ L3670:
     Public Sub JustifyLine()
 
         Dim cur_count As Integer
-        Dim num As Integer
         Dim pos As Integer
         Dim c As Integer
         Dim prev_char As Integer

@@ -170,7 +170,6 @@ Friend Class frmHex
         ' MODIFIES : mSelectedItem, the selection in mLV
 
         ' declarations:
-        Dim file_name As String
         Dim file_size, file_sector As Integer
 
         ' Any sector below the root sector is reported as "$" without scanning the list.

@@ -96,7 +96,6 @@ Partial Public Class frmMain
         ' entry finds it again by name, not by row index.
         mLV.Sorting = System.Windows.Forms.SortOrder.Ascending
         'show each file in catalogue
-        GetStartSectorOfDrive(drive)
         For t_entry = 0 To GetNumberOfDirEntries(drive) - 1
             ' GetDirOffset gives the byte where this entry's name starts in the first catalogue
             ' sector. The matching load, exec, size and sector fields are read 256 bytes (&H100)
@@ -584,12 +583,6 @@ Partial Public Class frmMain
     Private Sub lvwDB0_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvwDB0.MouseDown, lvwDB1.MouseDown
 
         Dim button As System.Windows.Forms.MouseButtons = e.Button
-        Dim modifier As System.Windows.Forms.Keys
-        modifier = CInt(System.Windows.Forms.Control.ModifierKeys / &H10000)
-
-        Dim startXpos As Single = CSng(e.X * 15)
-        Dim startYpos As Single = CSng(e.Y * 15)
-
         'The sender is the ListView that was clicked
         Dim t_lvw As System.Windows.Forms.ListView
         t_lvw = CType(sender, System.Windows.Forms.ListView)
@@ -815,15 +808,11 @@ Partial Public Class frmMain
     End Sub
     Private Sub lvwDB_AfterLabelEdit(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.LabelEditEventArgs) Handles lvwDB0.AfterLabelEdit, lvwDB1.AfterLabelEdit
         Dim NewLabel As String
-        Dim CancelEdit As Boolean
-        Dim t_oldname As String
         If mSelectedItem Is Nothing Then
             eventArgs.CancelEdit = True
             Exit Sub
         End If
-        CancelEdit = eventArgs.CancelEdit
         NewLabel = eventArgs.Label
-        t_oldname = mSelectedItem.Text
         ' Label is Nothing when the edit is cancelled or the text was not changed.
         If NewLabel Is Nothing Then
             eventArgs.CancelEdit = True
@@ -965,7 +954,7 @@ Partial Public Class frmMain
             Dim data As DataObject = New DataObject
             data.SetData(DataFormats.FileDrop, t_Flist)
             'does the drag drop effect
-            Dim copiedFiles As DragDropEffects = (mLV).DoDragDrop(data, DragDropEffects.Link Or DragDropEffects.Copy)
+            mLV.DoDragDrop(data, DragDropEffects.Link Or DragDropEffects.Copy)
         End If
         Me.Cursor = System.Windows.Forms.Cursors.Default
 

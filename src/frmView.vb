@@ -81,7 +81,6 @@ Friend Class frmView
     ''' </summary>
     Private Sub frmView_FormClosing(eventSender As System.Object, eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim Cancel As Integer = CInt(IIf(eventArgs.Cancel, 1, 0))
-        Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
         Try
             'If we aren't closed yet
             If Not done Then
@@ -693,8 +692,6 @@ Friend Class frmView
         Dim tmp1, total_entries As Integer
 
         Me.Text = "*EX"
-
-        Dim start_sector As Integer = GetStartSectorOfDrive(cur_drive)
 
         total_entries = GetNumberOfDirEntries(cur_drive)
 
