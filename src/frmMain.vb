@@ -28,7 +28,7 @@ Partial Public Class frmMain
             t_cmdline = VB.Command
             ' A command line starting with a quote loses its first and last characters, so a
             ' quoted path is passed on without its quotes.
-            If VB.Left(t_cmdline, 1) = Chr(34) Then t_cmdline = Mid(t_cmdline, 2, t_cmdline.Length - 2) '(remove ")
+            If VB.Left(t_cmdline, 1) = ControlChars.Quote Then t_cmdline = Mid(t_cmdline, 2, t_cmdline.Length - 2) '(remove ")
             ' Only an existing file is opened. Otherwise the blank disc built above stays loaded.
             If Dir(t_cmdline, FileAttribute.Normal) <> "" Then
                 OpenImage(t_cmdline)
@@ -110,7 +110,7 @@ Partial Public Class frmMain
             Next nLength
             ' The name ends at the first CR if there is one. Otherwise all seven characters are
             ' kept, and trailing spaces are trimmed below.
-            nLength = fname.IndexOf((Chr(13)).ToString) + 1
+            nLength = fname.IndexOf(vbCr) + 1
             If nLength > 0 Then
                 fname = fname.Substring(0, Math.Min(nLength - 1, fname.Length))
             End If
@@ -803,7 +803,7 @@ Partial Public Class frmMain
         Finally
             ' Handled stays False for every real key, so the ListView still does its own key
             ' handling after these actions.
-            eventArgs.Handled = (KeyCode = 0)
+            eventArgs.Handled = (KeyCode = System.Windows.Forms.Keys.None)
         End Try
     End Sub
     Private Sub lvwDB_AfterLabelEdit(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.LabelEditEventArgs) Handles lvwDB0.AfterLabelEdit, lvwDB1.AfterLabelEdit

@@ -142,9 +142,9 @@ Friend Class frmView
             ' and line feed) so the data shows as multiline text.
             g = 1
             Do
-                g = InStr(g, Data, Chr(13))
+                g = InStr(g, Data, vbCr)
                 If g Then
-                    Data = Data.Substring(0, Math.Min(g, Data.Length)) + Chr(10) + Data.Substring(g)
+                    Data = Data.Substring(0, Math.Min(g, Data.Length)) + vbLf + Data.Substring(g)
                     g = g + 1
                 End If
             Loop Until g = 0
@@ -411,7 +411,7 @@ Friend Class frmView
                 If a = 13 Then
                     ' Str puts a leading space on a positive number. The line number is
                     ' right-aligned to 5 characters, e.g. "   10".
-                    Dim msg As String = ("     " + Str(line_num)).Substring(Math.Max(("     " + Str(line_num)).Length - 5, 0)) + " " + stex.ToString() + Chr(13).ToString()
+                    Dim msg As String = ("     " + Str(line_num)).Substring(Math.Max(("     " + Str(line_num)).Length - 5, 0)) + " " + stex.ToString() + vbCr
                     ShowData(msg)
                 Else
                     If a < 32 Then
@@ -597,7 +597,7 @@ Friend Class frmView
                 stex.Append(Chr(DiscImg(file_offset + tmp1) And &H7F).ToString())
             Next
 
-            Dim tmps As Integer = (stex.ToString().IndexOf(Chr(13).ToString()) + 1)
+            Dim tmps As Integer = (stex.ToString().IndexOf(vbCr) + 1)
 
             If tmps > 0 Then
                 stex = New System.Text.StringBuilder(stex.ToString().Substring(0, Math.Min(tmps - 1, stex.ToString().Length)))
@@ -647,9 +647,9 @@ Friend Class frmView
             ' line.
             If Not dir_arr(idx, 0).StartsWith(dir_letter) And dir_letter = " " Then
                 If Not again Then
-                    ShowData(Chr(13).ToString())
+                    ShowData(vbCr)
                 End If
-                ShowData(Chr(13).ToString())
+                ShowData(vbCr)
                 i = 0
             End If
             dir_letter = dir_arr(idx, 0).Substring(0, Math.Min(1, dir_arr(idx, 0).Length))
@@ -658,7 +658,7 @@ Friend Class frmView
             ShowData(msg)
             ' Two entries are shown per output line.
             If ((i + 1) Mod 2) = 0 Then
-                ShowData(Chr(13).ToString())
+                ShowData(vbCr)
                 again = True
             Else
                 again = False
@@ -667,10 +667,10 @@ Friend Class frmView
         Next
 
         If Not again Then
-            ShowData(Chr(13).ToString())
+            ShowData(vbCr)
         End If
 
-        ShowData(Chr(13).ToString())
+        ShowData(vbCr)
 
         If done Then
             Close()
@@ -704,7 +704,7 @@ Friend Class frmView
                 stex.Append(Chr(DiscImg(file_offset + tmp1) And &H7F).ToString())
             Next
 
-            Dim tmps As Integer = (stex.ToString().IndexOf(Chr(13).ToString()) + 1)
+            Dim tmps As Integer = (stex.ToString().IndexOf(vbCr) + 1)
 
             If tmps > 0 Then
                 stex = New System.Text.StringBuilder(stex.ToString().Substring(0, Math.Min(tmps - 1, stex.ToString().Length)))
@@ -736,7 +736,7 @@ Friend Class frmView
         Next
 
         For i = 0 To total_entries - 1
-            ShowData(dir_arr(i) + Chr(13).ToString())
+            ShowData(dir_arr(i) + vbCr)
         Next
 
         If done Then
@@ -750,10 +750,10 @@ Friend Class frmView
     Public Sub ShowMap()
         Me.Text = "Free Disc Space Map"
         gName = "FreeSpace"
-        ShowData("Address : Length" + Chr(13).ToString())
+        ShowData("Address : Length" + vbCr)
         For i As Integer = 0 To FreeSpaceNum(cur_drive) - 1
             ' Address and length are shown as 6 hex digits, zero-padded on the left.
-            ShowData(("000000" + FreeSpaceMap(cur_drive, i).ToString("X")).Substring(Math.Max(("000000" + FreeSpaceMap(cur_drive, i).ToString("X")).Length - 6, 0)) + "  : " + ("000000" + FreeSpaceLen(cur_drive, i).ToString("X")).Substring(Math.Max(("000000" + FreeSpaceLen(cur_drive, i).ToString("X")).Length - 6, 0)) + Chr(13).ToString())
+            ShowData(("000000" + FreeSpaceMap(cur_drive, i).ToString("X")).Substring(Math.Max(("000000" + FreeSpaceMap(cur_drive, i).ToString("X")).Length - 6, 0)) + "  : " + ("000000" + FreeSpaceLen(cur_drive, i).ToString("X")).Substring(Math.Max(("000000" + FreeSpaceLen(cur_drive, i).ToString("X")).Length - 6, 0)) + vbCr)
         Next
 
         If done Then
@@ -808,7 +808,7 @@ Friend Class frmView
                 If tmp_rec < 32 Or tmp_rec = 127 Then tmp_rec = Asc(".")
                 stex.Append(Chr(tmp_rec).ToString())
             Next
-            ShowData(stex.ToString() + Chr(13).ToString())
+            ShowData(stex.ToString() + vbCr)
             i = i + max_rec
 
             bytes_left = bytes_left - max_rec
@@ -881,12 +881,12 @@ Friend Class frmView
         boot_option = DiscImg(o + 256 + 6) \ 16 And 3
 
 
-        ShowData(GetTitle(cur_drive) + " (" + CStr(seq_number) + ") FM" + Chr(13).ToString())
-        ShowData("Drive " + ds + "             Option" + Str(boot_option) + " (" + boot_string(boot_option) + ")" + Chr(13).ToString())
+        ShowData(GetTitle(cur_drive) + " (" + CStr(seq_number) + ") FM" + vbCr)
+        ShowData("Drive " + ds + "             Option" + Str(boot_option) + " (" + boot_string(boot_option) + ")" + vbCr)
 
         Dim tx As String = ("Dir. :" + ds + ".$" + New String(" ", 19)).Substring(0, Math.Min(19, ("Dir. :" + ds + ".$" + New String(" ", 19)).Length)) + " Lib. :" + ds + ".$"
 
-        ShowData(tx + Chr(13).ToString() + Chr(13).ToString())
+        ShowData(tx + vbCr + vbCr)
 
     End Sub
 
@@ -916,7 +916,7 @@ Friend Class frmView
 
             stex = ""
             num_of_bytes = Disassemble(file_offset, l_addr, stex)
-            ShowData(stex + Chr(13).ToString())
+            ShowData(stex + vbCr)
 
             ' Disassemble returns the length of the instruction it decoded. The file offset and
             ' the shown address move on together.
