@@ -473,7 +473,7 @@ Module Module2
 
     Sub LoadDisc_DSD(ByRef FileN As String)
         Dim Data(255) As Byte
-        Dim e, sector, track, a, b, offset As Integer
+        Dim e, dTrack, track, a, b, offset As Integer
 
         NewDisc(0, 80, False)                                                               ' Formats and initializes a side of a disc
         NewDisc(1, 80, False)
@@ -491,12 +491,12 @@ Module Module2
             If fMainForm.mnuOptionsInterleaved.Checked Then
                 ' File track t maps to image track t\2 on side 0 or t\2+80 on side 1. Sector b =
                 ' 25 is on track 2 and lands at 1*2560 + 5*256.
-                sector = (track \ 2) + ((track Mod 2) * 80)
+                dTrack = (track \ 2) + ((track Mod 2) * 80)
             Else
-                sector = track
+                dTrack = track
             End If
 
-            offset = (sector * 256 * 10) + (b Mod 10) * 256
+            offset = (dTrack * 256 * 10) + (b Mod 10) * 256
 
             ' Sectors past the end of the image are dropped.
             If offset + &HFF < DiscImg.Length Then
