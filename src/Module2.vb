@@ -278,7 +278,7 @@ Module Module2
 
         '-- add the file in
 
-        If fileLength > 0 Then                                                    ' Only read file if it has length
+        If fileLength > 0 Then                                              ' Only read file if it has length
             FileOpen(1, FileN, OpenMode.Binary)
             ReDim Buffer(fileLength - 1)
             FileGet(1, Buffer)
